@@ -50,8 +50,8 @@ Partial Public Class main
         totalcds = 0
         totalfile = 0
 
-        If Dir(CallaTiaPath + "\CDXML\*.cdx") <> "" Then
-            fP = Dir(CallaTiaPath + "\CDXML\*.cdx")
+        If Dir(CallaTiaPath + "\CDXML\*.CDX") <> "" Then
+            fP = Dir(CallaTiaPath + "\CDXML\*.CDX")
             ' Dir() with no argument continues the search started above. Nothing inside this loop
             ' may start another Dir search.
             Do While fP <> ""
