@@ -50,6 +50,7 @@ Partial Public Class main
             Dim LookingFor2 As String
             LookingFor2 = UCase(Mid(e.Url.LocalPath, InStr(e.Url.LocalPath, "||") + 2))
             Select Case LookingFor2
+                ' The modes are set through the mode list, which gotoHome reads the mode from.
                 Case "UPDATESOFTWARE"
                     answer = CShort(MsgBox("CallaTia.Net will need to shutdown in order to download and install the current version." & vbCrLf & "Are you sure you want to do this?", MsgBoxStyle.YesNo, "CallaTia.Net"))
                     If answer = vbYes Then
@@ -63,16 +64,16 @@ Partial Public Class main
                     scanCD.ShowDialog()
                     gotoHome()
                 Case "ALLFILESMODE"
-                    searchMode = "All"
+                    SearchCMB.SelectedItem = " All Files"
                     gotoHome()
                 Case "IMAGEMODE"
-                    searchMode = "Images"
+                    SearchCMB.SelectedItem = " Image Files"
                     gotoHome()
                 Case "SOUNDMODE"
-                    searchMode = "Sounds"
+                    SearchCMB.SelectedItem = " Sound Files"
                     gotoHome()
                 Case "DOCMODE"
-                    searchMode = "Documents"
+                    SearchCMB.SelectedItem = " Document Files"
                     gotoHome()
                 Case "OPTIONS"
                     Preferences.ShowDialog()
@@ -93,8 +94,9 @@ Partial Public Class main
             If InStr(e.Url.LocalPath, "OldFormat=") > 0 Then
                 'This BAD scan. Must Warn and Rescan
                 MsgBox("This feature was added after you scanned this CD. Please re-scan the CD to use this feature. Thank you.")
-                ' Navigating to the current path again redraws the page the command came from.
-                browser.Navigate(browser.Url.LocalPath)
+                ' Navigating to the current path again redraws the page the command came from. A
+                ' browser with no engine behind it (Mono) has no current page.
+                If browser.Url IsNot Nothing Then browser.Navigate(browser.Url.LocalPath)
             End If
 
             'Begin code to open/save files
@@ -108,6 +110,8 @@ Partial Public Class main
                 ' "OpenCDFile=7*\*disc1" gives FileID "7" and CDReqd "disc1", which is read from
                 ' CallaTiaPath\CDXML\disc1.
                 locateString = Mid(e.Url.LocalPath, InStr(e.Url.LocalPath, "OpenCDFile=") + 11)
+                ' A local path keeps "/" where Windows shows "" (Mono on Linux), so "*/*" is read as "*\*".
+                locateString = Replace(locateString, "/", "\")
                 FileID = Strings.Left(locateString, InStr(locateString, "*\*") - 1)
                 locateString = Mid(locateString, InStr(locateString, "*\*") + 3)
 
@@ -227,7 +231,7 @@ Partial Public Class main
                 fileInfo.Close()
                 fileInfo = Nothing
 
-                browser.Navigate(browser.Url.LocalPath)
+                If browser.Url IsNot Nothing Then browser.Navigate(browser.Url.LocalPath)
             End If
             'End Code to Open/Save Files
 

@@ -35,6 +35,7 @@ Partial Public Class main
         currentPage = 1
         Dim findText As String = SearchBox.Text
         Dim thisPageFiles As Long
+        Dim hitsBeforeDisc As Long = 0
 
         Dim totalFilesScanned As Integer = 0
 
@@ -85,7 +86,8 @@ Partial Public Class main
             resultLines = ""
             savedResultsData = ""
             startLoc = (currentPage * resultsPerPage) + 1 - resultsPerPage
-            thisPageFiles = 0
+            ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
+            thisPageFiles = hitsBeforeDisc
             currentFoundCount = 0
             FileOpen(2, Application.StartupPath & "\header.htm", OpenMode.Input)
             Do
@@ -129,6 +131,7 @@ Partial Public Class main
                     End If
 
                     gerres = tempXml.SelectNodes("/CallaTia/CDVolume/FileInfo[FileName[contains(., " & XPathLiteral(UCase(findText)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(findText)) & ")]]")
+                    hitsBeforeDisc = thisPageFiles
 
                     If thisPageFiles + gerres.Count < startLoc Then
                         thisPageFiles = thisPageFiles + gerres.Count

@@ -10,6 +10,7 @@ Partial Public Class main
     Public Sub StartDocSurfing()
         Dim fileReader As String
         Dim gnPage As Long
+        Dim hitsBeforeDisc As Long = 0
         Dim dataOK As Boolean
         Dim discTitle3 As String
         Dim totalPage As Short
@@ -82,7 +83,8 @@ Partial Public Class main
             ' First result number on this page. For example, page 3 with 20 results per page gives
             ' (3*20+1)-20 = 41.
             currentPageH = ((currentPage * resultsPerPage + 1) - resultsPerPage)
-            gnPage = 0
+            ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
+            gnPage = hitsBeforeDisc
             i = 0
             ' Get header
 
@@ -126,6 +128,7 @@ Partial Public Class main
                                            " FileExt='.DOC' or" & _
                                            " FileExt='.XLS'" & _
                                            "][" & "FileName" & "[contains(." & ", " & Chr(34) & UCase(searchText) & Chr(34) & ")]" & " or FilePath" & "[contains(." & ", " & Chr(34) & UCase(searchText) & Chr(34) & ")]" & "]")
+                    hitsBeforeDisc = gnPage
 
                     ' All of this disc's matches fall before the first result of the current page.
                     ' They are only counted into gnPage and the progress figures are refreshed.

@@ -96,6 +96,7 @@ Public Sub StartSoundSurfing()
 
         ' Go thru the for pages
         Dim totalHits As Long = 0
+        Dim hitsBeforeDisc As Long = 0
 
         Do 'Start of pages
             requestedPage = requestedPage + 1
@@ -107,7 +108,8 @@ Public Sub StartSoundSurfing()
             ' this position are skipped rather than written.
             memBuffer = (currentPage * resultsPerPage) + 1 - resultsPerPage
             partialHits = 0
-            totalHits = 0
+            ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
+            totalHits = hitsBeforeDisc
 
             'Read the Header File
 
@@ -155,6 +157,7 @@ Public Sub StartSoundSurfing()
                     ' XPath contains() is case-sensitive, so the search term is upper-cased before
                     ' the match. The extension test matches only these exact upper-case values.
                     scanNodeList = xmlDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FileExt='.WAV' or FileExt='.MP3' or FileExt='.CDA'][FileName[contains(., """ & UCase(SearchText) & """)] or FilePath[contains(., """ & UCase(SearchText) & """)]]")
+                    hitsBeforeDisc = totalHits
 
 
 

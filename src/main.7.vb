@@ -60,6 +60,7 @@ Partial Public Class main
         Dim thumbpath As String
         Dim indentquery As String
         Dim fileCount As Long
+        Dim hitsBeforeDisc As Long = 0
 
         ' FileOpen on a file number still in use raises an error, so numbers 1 and 2 are
         ' closed first in case an earlier run left them open.
@@ -81,7 +82,8 @@ Partial Public Class main
             ' First result row of this page. For example, currentPage 3 with rowsPerPage 20
             ' gives 41.
             rs = (currentPage * rowsPerPage) + 1 - rowsPerPage
-            fileCount = 0
+            ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
+            fileCount = hitsBeforeDisc
             resultSize = 0
 
             ' The template is reread for every page because Replace consumes its placeholders.
@@ -115,6 +117,7 @@ Partial Public Class main
                     ' XPath 1.0 contains() is case-sensitive. The term is upper-cased before
                     ' it is inserted between double quotes.
                     recXML = CallaTia2XMLDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePreviewCd='Y'][FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG'][FileName[contains(., """ & UCase(searchString) & """)] or FilePath[contains(., """ & UCase(searchString) & """)]]")
+                    hitsBeforeDisc = fileCount
 
                     ' Every match on this disc falls before row rs, so only the count is
                     ' carried forward and no result nodes are visited.
@@ -279,10 +282,10 @@ Partial Public Class main
 
             header = Replace(header, "_SearchText", System.Net.WebUtility.HtmlEncode(searchString))
 
-            ' Index of the first result on this page. For example, pageCounter 3 with
-            ' resultsPerPage 20 gives 41.
-            header = Replace(header, "_minPage", CStr(pageCounter * resultsPerPage - resultsPerPage) + 1)
-            header = Replace(header, "_maxPerPage", IIf(totalResults > rowsPerPage, rowsPerPage, totalResults))
+            ' Index of the first result on this page, at rowsPerPage thumbnails a page. For example,
+            ' pageCounter 3 with rowsPerPage 16 gives 33; the last one shown is the count so far.
+            header = Replace(header, "_minPage", CStr(pageCounter * rowsPerPage - rowsPerPage) + 1)
+            header = Replace(header, "_maxPerPage", totalResults)
             header = Replace(header, "_resultsData", pictureGallery)
 
             If resultSize > 0 Then searchPageCounter = searchPageCounter + 1

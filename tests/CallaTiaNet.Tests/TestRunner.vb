@@ -22,7 +22,8 @@ Public Module TestRunner
                     Console.WriteLine(info.ExceptionStackTrace)
                 End Sub
             runner.OnExecutionComplete = Sub(info) finished.Set()
-            runner.Start(parallel:=False)
+            ' TEST_CLASS (a full class name) runs that class alone.
+            runner.Start(Environment.GetEnvironmentVariable("TEST_CLASS"), parallel:=False)
             finished.WaitOne()
             While runner.Status <> AssemblyRunnerStatus.Idle
                 Thread.Sleep(100)

@@ -38,7 +38,7 @@ Public Module Ui
                      End Try
                  End Sub)
         done.WaitOne()
-        If failure IsNot Nothing Then Throw New Exception("On the UI thread: " & failure.Message, failure)
+        If failure IsNot Nothing Then Throw New Exception("On the UI thread: " & failure.GetBaseException().ToString(), failure)
     End Sub
 
     Public Function Run(Of T)(ByVal f As Func(Of T)) As T

@@ -1,0 +1,134 @@
+Public Class ExploreTests
+
+    ''' <summary>A disc with nested folders; opened through the Explore button and the SelectCD dialog.</summary>
+    Private Shared Function OpenDisc(ByVal m As CallaTia.Net.main, Optional ByVal cancelBuild As Boolean = False) As String
+        Dim data = Ui.FreshData(m)
+        Dim disc As New Catalogue With {.Title = "Family archive", .Label = "ARCHIVE_01"}
+        disc.Add("\", "README.TXT", 10).Add("\PHOTOS", "BEACH.JPG", 20).Add("\PHOTOS\2006", "BEACH PARTY.JPG", 30) _
+            .Add("\PHOTOS\2006", "SNOW.JPG", 40).Add("\PHOTOS\2006\SUMMER", "SUN.GIF", 50).Add("\MUSIC", "SONG.MP3", 60) _
+            .Save(data, "ARCHIVE.CDX")
+        Ui.Shown.Clear()
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim pick = TryCast(f, CallaTia.Net.SelectCD)
+                                   If pick Is Nothing OrElse pick.CDTitles.Items.Count = 0 Then Return False
+                                   pick.CDTitles.Items(0).Selected = True
+                                   pick.CDTitles.Items(0).Focused = True
+                                   pick.OK_Button.PerformClick()
+                                   Return True
+                               End Function)
+                   Ui.WhenOpen(Function(f)
+                                   If Not f.GetType().FullName.Contains("MessageBox") Then Return False
+                                   Ui.Shown.Add(Ui.MessageText(f))
+                                   If cancelBuild Then m.exploreCancel.PerformClick()
+                                   f.DialogResult = DialogResult.OK
+                                   Return True
+                               End Function)
+                   Ui.AnswerMessages(DialogResult.OK)
+                   m.ToolStripButton7.PerformClick()
+               End Sub)
+        Return data
+    End Function
+
+    Private Shared Function Tags(ByVal nodes As TreeNodeCollection) As List(Of String)
+        Dim all As New List(Of String)
+        For Each n As TreeNode In nodes
+            all.Add(n.Tag & "=" & n.Text)
+            all.AddRange(Tags(n.Nodes))
+        Next
+        Return all
+    End Function
+
+    <Fact>
+    Public Sub ExploreBuildsTheFolderTreeSavesItAndLoadsItAgain()
+        Dim m = Ui.MainForm()
+        Dim data = OpenDisc(m)
+        Assert.Contains("upgraded", Ui.Shown(0))
+        Assert.Contains("completed", Ui.Shown(1))
+        Dim expected = {"\=\", "\PHOTOS\=PHOTOS", "\PHOTOS\2006\=2006", "\PHOTOS\2006\SUMMER\=SUMMER", "\MUSIC\=MUSIC"}
+        Assert.Equal(expected, Ui.Run(Function() Tags(m.Folders.Nodes)))
+        Assert.True(File.Exists(Path.Combine(data, "CDXML", "ARCHIVE.CDT")))
+        Assert.Equal("Family archive", Ui.Run(Function() m.CDTitle.Text))
+
+        ' The second time the tree comes from the .CDT file, with no upgrade.
+        Ui.Shown.Clear()
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim pick = TryCast(f, CallaTia.Net.SelectCD)
+                                   If pick Is Nothing OrElse pick.CDTitles.Items.Count = 0 Then Return False
+                                   pick.CDTitles.Items(0).Selected = True
+                                   pick.CDTitles.Items(0).Focused = True
+                                   pick.OK_Button.PerformClick()
+                                   Return True
+                               End Function)
+                   m.ToolStripButton14.PerformClick()
+               End Sub)
+        Assert.Empty(Ui.Shown)
+        Assert.Equal(expected, Ui.Run(Function() Tags(m.Folders.Nodes)))
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheBuildDeletesThePartialTree()
+        Dim m = Ui.MainForm()
+        Dim data = OpenDisc(m, cancelBuild:=True)
+        Assert.Contains("aborted", Ui.Shown(1))
+        Assert.False(File.Exists(Path.Combine(data, "CDXML", "ARCHIVE.CDT")))
+        Assert.Equal(0, Ui.Run(Function() m.Folders.Nodes.Count))
+    End Sub
+
+    <Fact>
+    Public Sub AFolderListsExactlyItsFilesWithIcons()
+        Dim m = Ui.MainForm()
+        OpenDisc(m)
+        Dim listed = Ui.Run(Function()
+                                m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, "\\PHOTOS\2006")
+                                Return m.Files.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "|" & i.SubItems(1).Text & "|" & i.ImageKey).ToArray()
+                            End Function)
+        Assert.Equal({"BEACH PARTY.JPG|30|.JPG", "SNOW.JPG|40|.JPG"}, listed)
+        Assert.NotNull(Ui.Run(Function() m.CDExplorerIcons.Images(".JPG")))
+    End Sub
+
+    <Fact>
+    Public Sub SearchingTheSameTextAgainStepsToTheNextMatch()
+        Dim m = Ui.MainForm()
+        OpenDisc(m)
+        Dim selected = Function() Ui.Run(Function() m.Folders.SelectedNode.Tag & m.Files.SelectedItems(0).Text)
+        Ui.Run(Sub()
+                   m.SearchBox.Text = "beach"
+                   m.SearchButton.PerformClick()
+               End Sub)
+        Assert.Equal("\PHOTOS\BEACH.JPG", selected())
+        Ui.Run(Sub() m.SearchButton.PerformClick())
+        Assert.Equal("\PHOTOS\2006\BEACH PARTY.JPG", selected())
+        Ui.Run(Sub() m.SearchButton.PerformClick())
+        Assert.Equal("\PHOTOS\BEACH.JPG", selected())
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAFileAsksForTheDiscByItsLabel()
+        Dim m = Ui.MainForm()
+        OpenDisc(m)
+        Ui.Shown.Clear()
+        Dim options = Ui.Run(Function()
+                                 m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, "\\PHOTOS\2006")
+                                 m.Files.Items(1).Selected = True
+                                 Dim o As New CallaTia.Net.CDFileOptions
+                                 Ui.AnswerMessages(DialogResult.Cancel)
+                                 Assert.False(m.initFileOption(o, ""))
+                                 Return o
+                             End Function)
+        Assert.Equal("Please insert the CD labeled Family archive and hit OK", Ui.Shown(0))
+        Assert.Equal("\PHOTOS\2006\SNOW.JPG", options.fullfilepath)
+        Assert.Equal("ARCHIVE_01", options.volumeLabel.Text)
+
+        ' The result link of a search and the file menu reach the same prompt.
+        Ui.Run(Sub()
+                   Ui.AnswerMessages(DialogResult.Cancel, 2)
+                   Ui.ClickLink(m, "CDCommand||OpenCDFile=4*\*ARCHIVE.CDX")
+                   m.OpenFileOptionsToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal(3, Ui.Shown.Count)
+        Assert.All(Ui.Shown, Sub(s) Assert.Contains("Family archive", s))
+    End Sub
+
+End Class
