@@ -244,6 +244,8 @@ Public Class ManageCDs
         ' them.
         main.ExploreFile = CDTitles.FocusedItem.Tag
         main.CDTitle.Text = CDTitles.FocusedItem.Text
+        ' A disc explored before stays cached until cleared, as the Explore button does.
+        main.exploreXML = Nothing
         main.CDExplore.Visible = True
         main.CDExploreHolder.Visible = True
         'Close

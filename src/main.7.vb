@@ -455,7 +455,7 @@ Partial Public Class main
     Private Sub initSearch()
         ' Repeating the last explorer search keeps ExplorerFileIndex and shownfolder, so the
         ' explorer resumes instead of starting over.
-        If lastExplorerSearch = SearchBox.Text Then searchagain = True
+        searchagain = (lastExplorerSearch = SearchBox.Text)
         If searchagain = False Then
             ExplorerFileIndex = 0
             shownfolder = False

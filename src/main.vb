@@ -10,8 +10,8 @@ Partial Public Class main
     Dim drive As DriveInfo
     Dim drives() As DriveInfo
     ''' <summary>
-    ''' Both flags start as False when the form is created and keep their last value between uses
-    ''' until reset.
+    ''' Both flags start as False when the form is created. shownfolder keeps its last value between
+    ''' uses until reset; searchagain tells each search whether it repeats the last one.
     ''' </summary>
     Dim shownfolder As Boolean
     Dim searchagain As Boolean

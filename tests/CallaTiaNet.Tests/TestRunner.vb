@@ -14,6 +14,7 @@ Public Module TestRunner
     Public Function Main() As Integer
         Dim path As String = GetType(TestRunner).Assembly.Location
         Using runner As AssemblyRunner = AssemblyRunner.WithoutAppDomain(path)
+            runner.OnTestStarting = Sub(info) Console.WriteLine("RUN  " & info.TypeName & "." & info.MethodName)
             runner.OnTestPassed = Sub(info) Interlocked.Increment(passed)
             runner.OnTestFailed =
                 Sub(info)
@@ -30,8 +31,10 @@ Public Module TestRunner
             End While
         End Using
         Console.WriteLine(passed & " passed, " & failed & " failed")
-        Ui.Shutdown()
-        Return If(failed = 0 AndAlso passed > 0, 0, 1)
+        Console.Out.Flush()
+        ' Ends here, with the forms still open on the UI thread, rather than in their teardown.
+        Environment.Exit(If(failed = 0 AndAlso passed > 0, 0, 1))
+        Return 1
     End Function
 
 End Module

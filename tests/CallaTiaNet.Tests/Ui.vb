@@ -12,8 +12,6 @@ Public Module Ui
 
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private uiThread As Thread
-    Private ReadOnly pending As New List(Of Func(Of Form, Boolean))
-    Private ticker As System.Windows.Forms.Timer
     Public ReadOnly Shown As New List(Of String)
 
     ''' <summary>Runs action on the UI thread and waits for it.</summary>
@@ -53,30 +51,27 @@ Public Module Ui
         Next
     End Sub
 
-    Public Sub Shutdown()
-        work.CompleteAdding()
-    End Sub
-
     ''' <summary>
-    ''' The next open form for which handle answers True is handed to it, on the UI thread, while
-    ''' a modal loop runs. Call on the UI thread before the action that opens the form.
+    ''' The first open form for which handle answers True is handed to it, on the UI thread, while
+    ''' a modal loop runs. Call on the UI thread before the action that opens the form. Each call
+    ''' has its own timer, so a handler can itself open a form that another handler answers.
     ''' </summary>
     Public Sub WhenOpen(ByVal handle As Func(Of Form, Boolean))
-        pending.Add(handle)
-        If ticker Is Nothing Then
-            ticker = New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler ticker.Tick, AddressOf Tick
-            ticker.Start()
-        End If
-    End Sub
-
-    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
-        If pending.Count = 0 Then Exit Sub
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If Not f.Visible OrElse pending.Count = 0 Then Continue For
-            Dim handle = pending(0)
-            If handle(f) Then pending.RemoveAt(0)
-        Next
+        Dim ticker As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim busy As Boolean = False
+        AddHandler ticker.Tick,
+            Sub()
+                If busy Then Exit Sub
+                busy = True
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Visible AndAlso handle(f) Then
+                        ticker.Stop()
+                        Exit For
+                    End If
+                Next
+                busy = False
+            End Sub
+        ticker.Start()
     End Sub
 
     ''' <summary>The text a message box shows.</summary>
@@ -91,14 +86,13 @@ Public Module Ui
 
     ''' <summary>Answers the next n message boxes with answer, noting their texts in Shown.</summary>
     Public Sub AnswerMessages(ByVal answer As DialogResult, Optional ByVal n As Integer = 1)
-        For i As Integer = 1 To n
-            WhenOpen(Function(f)
-                         If Not f.GetType().FullName.Contains("MessageBox") Then Return False
-                         Shown.Add(MessageText(f))
-                         f.DialogResult = answer
-                         Return True
-                     End Function)
-        Next
+        WhenOpen(Function(f)
+                     If Not f.GetType().FullName.Contains("MessageBox") Then Return False
+                     Shown.Add(MessageText(f))
+                     f.DialogResult = answer
+                     If n > 1 Then AnswerMessages(answer, n - 1)
+                     Return True
+                 End Function)
     End Sub
 
     ''' <summary>The program's main window, loaded as at a start, with its data folder in a new temporary folder.</summary>

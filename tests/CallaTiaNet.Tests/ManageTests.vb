@@ -1,0 +1,174 @@
+Imports System.Drawing
+
+Public Class ManageTests
+
+    ''' <summary>Opens Manage CDs from its button and hands the open dialog to act.</summary>
+    Private Shared Sub WithManageCDs(ByVal m As CallaTia.Net.main, ByVal act As Action(Of CallaTia.Net.ManageCDs))
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim manage = TryCast(f, CallaTia.Net.ManageCDs)
+                                   If manage Is Nothing Then Return False
+                                   act(manage)
+                                   If manage.Visible Then manage.CancelBut.PerformClick()
+                                   Return True
+                               End Function)
+                   m.ToolStripButton9.PerformClick()
+               End Sub)
+    End Sub
+
+    Private Shared Sub SelectDisc(ByVal manage As CallaTia.Net.ManageCDs, ByVal title As String)
+        Dim item = manage.CDTitles.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = title)
+        item.Selected = True
+        item.Focused = True
+    End Sub
+
+    <Fact>
+    Public Sub RenameWritesTheNewTitleIntoTheCatalogue()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Dim path = New Catalogue With {.Title = "Old name"}.Add("\", "NOTES.TXT").Save(data, "DISC.CDX")
+        Dim listed As String() = Nothing
+        WithManageCDs(m, Sub(manage)
+                             SelectDisc(manage, "Old name")
+                             manage.SelectedCD.Text = "New name"
+                             manage.RenameCD.PerformClick()
+                             listed = manage.CDTitles.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+                         End Sub)
+        Assert.Equal({"New name"}, listed)
+        Dim doc As New XmlDocument
+        Dim reader As New CallaTia.Net.FileSearch
+        reader.descryptCDXML(path, doc)
+        Assert.Equal("New name", doc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle").Value)
+        Ui.Run(Sub()
+                   m.SearchCMB.SelectedItem = " All Files"
+                   m.SearchBox.Text = "notes"
+                   m.SearchButton.PerformClick()
+               End Sub)
+        Assert.Contains("New name", Ui.StartupFile("Results1.html"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveDeletesTheCatalogueItsTreeAndItsThumbnails()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Call New Catalogue With {.Title = "Keep"}.Add("\", "A.TXT").Save(data, "KEEP.CDX")
+        Call New Catalogue With {.Title = "Drop"}.Add("\", "B.TXT").Save(data, "DROP.CDX")
+        File.WriteAllText(IO.Path.Combine(data, "CDXML", "DROP.CDT"), "tree")
+        Directory.CreateDirectory(IO.Path.Combine(data, "CDXML", "DROP"))
+        File.WriteAllText(IO.Path.Combine(data, "CDXML", "DROP", "-_callaTia_JPG-callaTia_B.gif"), "gif")
+        Ui.Shown.Clear()
+        WithManageCDs(m, Sub(manage)
+                             SelectDisc(manage, "Drop")
+                             Ui.AnswerMessages(DialogResult.Yes)
+                             manage.RemoveCD.PerformClick()
+                         End Sub)
+        Assert.Contains("Drop", Ui.Shown(0))
+        Assert.Equal({"KEEP.CDX"}, Directory.GetFileSystemEntries(IO.Path.Combine(data, "CDXML")).Select(Function(p) IO.Path.GetFileName(p)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub StatisticsTotalTheCatalogues()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Call New Catalogue().Add("\", "A.TXT", 5000000).Add("\", "B.TXT", 2000000).Save(data, "ONE.CDX")
+        Call New Catalogue().Add("\", "C.TXT", 4000000).Save(data, "TWO.CDX")
+        Ui.Run(Sub() m.ViewStatisticsToolStripMenuItem.PerformClick())
+        Dim page = Ui.StartupFile("statistics.htm")
+        Assert.Contains("Catalogued CDs: <b>2</b>", page)
+        Assert.Contains("Catalogued files: <b>3</b>", page)
+        Assert.Contains("Data catalogued: <b>11mb</b>", page)
+        Assert.Contains("_totalDiscs", Ui.StartupFile("statistics.html"))
+    End Sub
+
+    <Fact>
+    Public Sub MaxPagesChoiceIsSavedAndBoundsTheNextSearch()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Dim many As New Catalogue
+        For i = 1 To 30 : many.Add("\", "LOG" & i & ".TXT") : Next
+        many.Save(data, "LOGS.CDX")
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
+                                   If prefs Is Nothing Then Return False
+                                   prefs.MaxResults.SelectedItem = " 1 Page Maximum"
+                                   prefs.OK_Button.PerformClick()
+                                   Return True
+                               End Function)
+                   m.PreferencesToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal("1", GetSetting("CallaTia.Net 2006", "Config", "MaxPage", ""))
+        Ui.Run(Sub()
+                   m.SearchCMB.SelectedItem = " All Files"
+                   m.SearchBox.Text = "log"
+                   m.SearchButton.PerformClick()
+               End Sub)
+        Assert.True(File.Exists(IO.Path.Combine(Application.StartupPath, "Results1.html")))
+        Assert.False(File.Exists(IO.Path.Combine(Application.StartupPath, "Results2.html")))
+        Ui.Run(Sub() m.CallaTiaMaxPage = 0)
+    End Sub
+
+    <Fact>
+    Public Sub AudioServersComeFromTheTrackTitleServiceAndAreSaved()
+        Dim m = Ui.MainForm()
+        Dim servers As String() = Nothing
+        Dim address As String = Nothing
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
+                                   If prefs Is Nothing Then Return False
+                                   prefs.GetTrackNames.Checked = True
+                                   servers = prefs.AudioServers.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+                                   address = prefs.TheAudioServer.Text
+                                   prefs.OK_Button.PerformClick()
+                                   Return True
+                               End Function)
+                   Ui.ClickLink(m, "CDCommand||OPTIONS")
+               End Sub)
+        Assert.Equal({"us.freedb.org"}, servers)
+        Assert.Equal("http://us.freedb.org", address)
+        Assert.Equal("True", GetSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", ""))
+        Assert.Equal("0", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", ""))
+        Assert.Equal("US.FREEDB.ORG", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
+        SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", "False")
+    End Sub
+
+    <Fact>
+    Public Sub ScanDialogListsNoDriveHereAndCancelGoesHome()
+        Dim m = Ui.MainForm()
+        Dim startEnabled As Boolean = True
+        File.Delete(IO.Path.Combine(Application.StartupPath, "homepage.htm"))
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim scan = TryCast(f, CallaTia.Net.scanCD)
+                                   If scan Is Nothing Then Return False
+                                   scan.Button6.PerformClick()
+                                   startEnabled = scan.StartScan.Enabled
+                                   scan.Cancel.PerformClick()
+                                   Return True
+                               End Function)
+                   m.ToolStripButton5.PerformClick()
+               End Sub)
+        Assert.False(startEnabled)
+        Assert.True(File.Exists(IO.Path.Combine(Application.StartupPath, "homepage.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub ThumbnailIsWrittenAsGif()
+        Dim folder = Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim source = IO.Path.Combine(folder, "photo.png")
+        Using picture As New Bitmap(64, 48)
+            picture.SetPixel(1, 1, Color.Red)
+            picture.Save(source, Imaging.ImageFormat.Png)
+        End Using
+        Dim thumb = IO.Path.Combine(folder, "photo.gif")
+        Dim box As New PictureBox With {.Width = 32, .Height = 24}
+        Assert.True(CallaTia.Net.Thumbnails.MakeThumbnail(box, source, thumb))
+        Using made = Image.FromFile(thumb)
+            Assert.Equal(Imaging.ImageFormat.Gif.Guid, made.RawFormat.Guid)
+            Assert.Equal(New Size(32, 24), made.Size)
+        End Using
+        Assert.False(CallaTia.Net.Thumbnails.MakeThumbnail(box, IO.Path.Combine(folder, "missing.png"), thumb))
+    End Sub
+
+End Class
