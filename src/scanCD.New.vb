@@ -401,6 +401,8 @@ contfileloop:
         Dim xmldoc As New System.Xml.XmlDocument
         xmldoc.Load(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename)
 
+        ' A cancel left over from an explore build must not cut this tree short.
+        ExploreClass.cancelTree = False
         ExploreClass.BuildTree(main.Folders, xmldoc, CDScanner.Directories.Count)
         status3.Text = "Done"
         status5.Text = "Working"

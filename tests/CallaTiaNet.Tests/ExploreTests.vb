@@ -22,9 +22,9 @@ Public Class ExploreTests
                                    Ui.Shown.Add(Ui.MessageText(f))
                                    If cancelBuild Then m.exploreCancel.PerformClick()
                                    f.DialogResult = DialogResult.OK
+                                   Ui.AnswerMessages(DialogResult.OK)
                                    Return True
                                End Function)
-                   Ui.AnswerMessages(DialogResult.OK)
                    m.ToolStripButton7.PerformClick()
                End Sub)
         Return data

@@ -135,6 +135,20 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub TheGalleryShowsSixteenThumbnailsAPage()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Ui.Run(Sub() m.CallaTiaMaxPage = 0)
+        Dim album As New Catalogue
+        For i = 1 To 20 : album.Add("\ALBUM", "IMG" & i & ".JPG", 10, "Y") : Next
+        album.Save(data, "ALBUM.CDX")
+        SearchInMode(m, " Image Files", "img")
+        Assert.Equal(16, Hits("Results1.html"))
+        Assert.Equal(4, Hits("Results2.html"))
+        Assert.Contains("Results <b>17</b> - <b>20</b>", Ui.StartupFile("Results2.html"))
+    End Sub
+
+    <Fact>
     Public Sub HomePageCommandsSearchAndSwitchMode()
         Dim m = Ui.MainForm()
         ThreeDiscs(m)

@@ -32,6 +32,7 @@ Public Module TestRunner
         End Using
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Console.Out.Flush()
+        Ui.Run(Sub() Application.Exit())
         ' Ends here, with the forms still open on the UI thread, rather than in their teardown.
         Environment.Exit(If(failed = 0 AndAlso passed > 0, 0, 1))
         Return 1

@@ -109,10 +109,13 @@ Public Module Ui
                    End Function)
     End Function
 
-    ''' <summary>Gives the main window a new, empty data folder, as Preferences does.</summary>
+    ''' <summary>Gives the main window a new, empty data folder, as Preferences does, and goes home.</summary>
     Public Function FreshData(ByVal m As CallaTia.Net.main) As String
         Dim folder As String = NewDataFolder()
-        Run(Sub() m.CallaTiaPath = folder)
+        Run(Sub()
+                m.CallaTiaPath = folder
+                m.gotoHome()
+            End Sub)
         Return folder
     End Function
 
