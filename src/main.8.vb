@@ -334,6 +334,8 @@ Partial Public Class main
 
         exploreCancel.Enabled = True
         ExploreClass.cancelTree = False
+        ' A search in the newly opened disc starts at its first match, whatever was searched before.
+        lastExplorerSearch = ""
 
         Files.Items.Clear()
         Application.DoEvents()

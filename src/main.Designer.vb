@@ -502,8 +502,7 @@ Partial Class main
         '
         'main
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(1000, 720)
         Me.Controls.Add(Me.ToolStrip1)
         Me.Controls.Add(Me.searchPanel)

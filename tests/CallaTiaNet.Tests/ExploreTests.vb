@@ -91,6 +91,11 @@ Public Class ExploreTests
     <Fact>
     Public Sub SearchingTheSameTextAgainStepsToTheNextMatch()
         Dim m = Ui.MainForm()
+        ' The same text searched on all discs first does not count as a repeat inside the disc.
+        Ui.Run(Sub()
+                   m.SearchBox.Text = "beach"
+                   m.SearchButton.PerformClick()
+               End Sub)
         OpenDisc(m)
         Dim selected = Function() Ui.Run(Function() m.Folders.SelectedNode.Tag & m.Files.SelectedItems(0).Text)
         Ui.Run(Sub()

@@ -67,6 +67,26 @@ Public Class ManageTests
     End Sub
 
     <Fact>
+    Public Sub ExploreFromManageOpensTheSelectedDisc()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Call New Catalogue With {.Title = "First"}.Add("\", "FIRST.TXT").Save(data, "FIRST.CDX")
+        Call New Catalogue With {.Title = "Second"}.Add("\", "SECOND.TXT").Save(data, "SECOND.CDX")
+        ' The third time the tree comes from First's .CDT, and its files must not be Second's.
+        For Each title In {"First", "Second", "First"}
+            Dim firstTime = Not File.Exists(IO.Path.Combine(data, "CDXML", UCase(title) & ".CDT"))
+            WithManageCDs(m, Sub(manage)
+                                 SelectDisc(manage, title)
+                                 If firstTime Then Ui.AnswerMessages(DialogResult.OK, 2)
+                                 manage.ExploreCD.PerformClick()
+                             End Sub)
+            Ui.Run(Sub() m.Folders.SelectedNode = m.Folders.Nodes(0))
+        Next
+        Assert.Equal("First", Ui.Run(Function() m.CDTitle.Text))
+        Assert.Equal({"FIRST.TXT"}, Ui.Run(Function() m.Files.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()))
+    End Sub
+
+    <Fact>
     Public Sub StatisticsTotalTheCatalogues()
         Dim m = Ui.MainForm()
         Dim data = Ui.FreshData(m)
