@@ -211,7 +211,7 @@ Partial Class main
         'ToolStrip2
         '
         Me.ToolStrip2.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton3, Me.ToolStripButton5, Me.ToolStripButton7, Me.ToolStripButton9, Me.ToolStripSeparator1, Me.pb1, Me.pb5, Me.ToolStripSeparator4, Me.ToolStripButton8, Me.ToolStripButton12, Me.ToolStripButton6})
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton3, Me.ToolStripButton6, Me.ToolStripButton5, Me.ToolStripButton7, Me.ToolStripButton9, Me.ToolStripSeparator1, Me.pb1, Me.pb5, Me.ToolStripSeparator4, Me.ToolStripButton8, Me.ToolStripButton12})
         Me.ToolStrip2.Location = New System.Drawing.Point(0, 68)
         Me.ToolStrip2.Name = "ToolStrip2"
         Me.ToolStrip2.Size = New System.Drawing.Size(1000, 25)
@@ -222,7 +222,6 @@ Partial Class main
         Me.ToolStripButton5.Text = "Scan CD"
         Me.ToolStripButton6.Name = "ToolStripButton6"
         Me.ToolStripButton6.Text = "Scan"
-        Me.ToolStripButton6.Visible = False
         Me.ToolStripButton7.Name = "ToolStripButton7"
         Me.ToolStripButton7.Text = "Explore CD"
         Me.ToolStripButton9.Name = "ToolStripButton9"
