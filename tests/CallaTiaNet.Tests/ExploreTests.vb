@@ -1,5 +1,17 @@
 Public Class ExploreTests
 
+    ''' <summary>Chooses the listed disc in the SelectCD dialog when it opens.</summary>
+    Private Shared Sub PickTheDisc()
+        Ui.WhenOpen(Function(f)
+                        Dim pick = TryCast(f, CallaTia.Net.SelectCD)
+                        If pick Is Nothing OrElse pick.CDTitles.Items.Count = 0 Then Return False
+                        pick.CDTitles.Items(0).Selected = True
+                        pick.CDTitles.Items(0).Focused = True
+                        pick.OK_Button.PerformClick()
+                        Return True
+                    End Function)
+    End Sub
+
     ''' <summary>A disc with nested folders; opened through the Explore button and the SelectCD dialog.</summary>
     Private Shared Function OpenDisc(ByVal m As CallaTia.Net.main, Optional ByVal cancelBuild As Boolean = False) As String
         Dim data = Ui.FreshData(m)
@@ -9,14 +21,7 @@ Public Class ExploreTests
             .Save(data, "ARCHIVE.CDX")
         Ui.Shown.Clear()
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim pick = TryCast(f, CallaTia.Net.SelectCD)
-                                   If pick Is Nothing OrElse pick.CDTitles.Items.Count = 0 Then Return False
-                                   pick.CDTitles.Items(0).Selected = True
-                                   pick.CDTitles.Items(0).Focused = True
-                                   pick.OK_Button.PerformClick()
-                                   Return True
-                               End Function)
+                   PickTheDisc()
                    Ui.WhenOpen(Function(f)
                                    If Not f.GetType().FullName.Contains("MessageBox") Then Return False
                                    Ui.Shown.Add(Ui.MessageText(f))
@@ -53,14 +58,7 @@ Public Class ExploreTests
         ' The second time the tree comes from the .CDT file, with no upgrade.
         Ui.Shown.Clear()
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim pick = TryCast(f, CallaTia.Net.SelectCD)
-                                   If pick Is Nothing OrElse pick.CDTitles.Items.Count = 0 Then Return False
-                                   pick.CDTitles.Items(0).Selected = True
-                                   pick.CDTitles.Items(0).Focused = True
-                                   pick.OK_Button.PerformClick()
-                                   Return True
-                               End Function)
+                   PickTheDisc()
                    m.ToolStripButton14.PerformClick()
                End Sub)
         Assert.Empty(Ui.Shown)

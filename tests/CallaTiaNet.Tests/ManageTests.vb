@@ -39,11 +39,7 @@ Public Class ManageTests
         Dim reader As New CallaTia.Net.FileSearch
         reader.descryptCDXML(path, doc)
         Assert.Equal("New name", doc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle").Value)
-        Ui.Run(Sub()
-                   m.SearchCMB.SelectedItem = " All Files"
-                   m.SearchBox.Text = "notes"
-                   m.SearchButton.PerformClick()
-               End Sub)
+        Ui.Search(m, " All Files", "notes")
         Assert.Contains("New name", Ui.StartupFile("Results1.html"))
     End Sub
 
@@ -118,11 +114,7 @@ Public Class ManageTests
                    m.PreferencesToolStripMenuItem.PerformClick()
                End Sub)
         Assert.Equal("1", GetSetting("CallaTia.Net 2006", "Config", "MaxPage", ""))
-        Ui.Run(Sub()
-                   m.SearchCMB.SelectedItem = " All Files"
-                   m.SearchBox.Text = "log"
-                   m.SearchButton.PerformClick()
-               End Sub)
+        Ui.Search(m, " All Files", "log")
         Assert.True(File.Exists(IO.Path.Combine(Application.StartupPath, "Results1.html")))
         Assert.False(File.Exists(IO.Path.Combine(Application.StartupPath, "Results2.html")))
         Ui.Run(Sub() m.CallaTiaMaxPage = 0)

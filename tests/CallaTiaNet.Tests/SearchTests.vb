@@ -19,14 +19,6 @@ Public Class SearchTests
                End Sub)
     End Sub
 
-    Private Shared Sub SearchInMode(ByVal m As CallaTia.Net.main, ByVal mode As String, ByVal text As String)
-        Ui.Run(Sub()
-                   m.SearchCMB.SelectedItem = mode
-                   m.SearchBox.Text = text
-                   m.SearchButton.PerformClick()
-               End Sub)
-    End Sub
-
     ''' <summary>Three catalogues: a picture disc, an office disc and a music disc.</summary>
     Private Shared Function ThreeDiscs(ByVal m As CallaTia.Net.main) As String
         Dim data = Ui.FreshData(m)
@@ -66,21 +58,21 @@ Public Class SearchTests
         Dim m = Ui.MainForm()
         Dim data = ThreeDiscs(m)
 
-        SearchInMode(m, " Image Files", "")
+        Ui.Search(m, " Image Files", "")
         Dim gallery = Ui.StartupFile("Results1.html")
         Assert.Equal(2, Hits("Results1.html"))
         Assert.Contains(data & "\CDXML\PICTURES\-_callaTia_JPG-callaTia_CAT.gif", gallery)
         Assert.Contains(data & "\CDXML\PICTURES\-PETS_callaTia_GIF-callaTia_DOG.gif", gallery)
         Assert.DoesNotContain("NOPREVIEW", gallery)
 
-        SearchInMode(m, " Document Files", "")
+        Ui.Search(m, " Document Files", "")
         Dim docs = Ui.StartupFile("Results1.html")
         Assert.Equal(3, Hits("Results1.html"))
         Assert.Contains("CATS.TXT", docs)
         Assert.Contains("BUDGET.XLS", docs)
         Assert.DoesNotContain("INDEX.HTM", docs)
 
-        SearchInMode(m, " Sound Files", "")
+        Ui.Search(m, " Sound Files", "")
         Dim sounds = Ui.StartupFile("Results1.html")
         Assert.Equal(3, Hits("Results1.html"))
         Assert.Contains("TRACK01.CDA", sounds)
@@ -92,7 +84,7 @@ Public Class SearchTests
     Public Sub NoHitShowsTheNotFoundNotice()
         Dim m = Ui.MainForm()
         ThreeDiscs(m)
-        SearchInMode(m, " All Files", "zebra")
+        Ui.Search(m, " All Files", "zebra")
         Assert.Equal(0, Hits("Results1.html"))
         Assert.Contains("did not match", Ui.StartupFile("ResultsCD.html"))
     End Sub
@@ -109,7 +101,7 @@ Public Class SearchTests
         For i = 1 To 40 : many.Add("\OLD", "REPORT" & (100 + i) & ".TXT") : Next
         many.Save(data, "MANY.CDX")
 
-        SearchInMode(m, " All Files", "report")
+        Ui.Search(m, " All Files", "report")
         Assert.Equal(20, Hits("Results1.html"))
         Assert.Equal(20, Hits("Results2.html"))
         Assert.Equal(5, Hits("Results3.html"))
@@ -142,7 +134,7 @@ Public Class SearchTests
         Dim album As New Catalogue
         For i = 1 To 20 : album.Add("\ALBUM", "IMG" & i & ".JPG", 10, "Y") : Next
         album.Save(data, "ALBUM.CDX")
-        SearchInMode(m, " Image Files", "img")
+        Ui.Search(m, " Image Files", "img")
         Assert.Equal(16, Hits("Results1.html"))
         Assert.Equal(4, Hits("Results2.html"))
         Assert.Contains("Results <b>17</b> - <b>20</b>", Ui.StartupFile("Results2.html"))
@@ -184,7 +176,7 @@ Public Class SearchTests
         For i = 1 To 50 : many.Add("\", "PHOTO" & i & ".TXT") : Next
         many.Save(data, "MANY.CDX")
         Ui.Run(Sub() m.CallaTiaMaxPage = 2)
-        SearchInMode(m, " All Files", "photo")
+        Ui.Search(m, " All Files", "photo")
         Assert.Equal(20, Hits("Results2.html"))
         Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Results3.html")))
     End Sub
@@ -196,13 +188,13 @@ Public Class SearchTests
         Dim stopIt As EventHandler = Sub() If m.searchPanel.Visible Then m.Button1.PerformClick()
         Ui.Run(Sub() AddHandler m.searchPanel.VisibleChanged, stopIt)
         Try
-            SearchInMode(m, " All Files", "cat")
+            Ui.Search(m, " All Files", "cat")
         Finally
             Ui.Run(Sub() RemoveHandler m.searchPanel.VisibleChanged, stopIt)
         End Try
         Assert.Equal(0, Hits("Results1.html"))
         ' The stop is not left behind for the next search.
-        SearchInMode(m, " All Files", "cat")
+        Ui.Search(m, " All Files", "cat")
         Assert.Equal(5, Hits("Results1.html"))
     End Sub
 

@@ -129,6 +129,15 @@ Public Module Ui
         Return File.ReadAllText(Path.Combine(Application.StartupPath, name))
     End Function
 
+    ''' <summary>Searches for text in a mode of the mode list, with the Search button.</summary>
+    Public Sub Search(ByVal m As CallaTia.Net.main, ByVal mode As String, ByVal text As String)
+        Run(Sub()
+                m.SearchCMB.SelectedItem = mode
+                m.SearchBox.Text = text
+                m.SearchButton.PerformClick()
+            End Sub)
+    End Sub
+
     ''' <summary>Raises the browser's Navigating event as a click on a page link would.</summary>
     Public Sub ClickLink(ByVal m As CallaTia.Net.main, ByVal link As String)
         Dim args As New WebBrowserNavigatingEventArgs(New Uri(New Uri(Application.StartupPath & "/"), link), "")
