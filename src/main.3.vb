@@ -110,7 +110,7 @@ Partial Public Class main
                 ' "OpenCDFile=7*\*disc1" gives FileID "7" and CDReqd "disc1", which is read from
                 ' CallaTiaPath\CDXML\disc1.
                 locateString = Mid(e.Url.LocalPath, InStr(e.Url.LocalPath, "OpenCDFile=") + 11)
-                ' A local path keeps "/" where Windows shows "" (Mono on Linux), so "*/*" is read as "*\*".
+                ' A local path keeps "/" where Windows shows "\" (Mono on Linux), so "*/*" is read as "*\*".
                 locateString = Replace(locateString, "/", "\")
                 FileID = Strings.Left(locateString, InStr(locateString, "*\*") - 1)
                 locateString = Mid(locateString, InStr(locateString, "*\*") + 3)
