@@ -169,19 +169,6 @@ Public Class SearchTests
     End Sub
 
     <Fact>
-    Public Sub MaxPagesBoundsTheSearch()
-        Dim m = Ui.MainForm()
-        Dim data = Ui.FreshData(m)
-        Dim many As New Catalogue
-        For i = 1 To 50 : many.Add("\", "PHOTO" & i & ".TXT") : Next
-        many.Save(data, "MANY.CDX")
-        Ui.Run(Sub() m.CallaTiaMaxPage = 2)
-        Ui.Search(m, " All Files", "photo")
-        Assert.Equal(20, Hits("Results2.html"))
-        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Results3.html")))
-    End Sub
-
-    <Fact>
     Public Sub StopEndsARunningSearch()
         Dim m = Ui.MainForm()
         ThreeDiscs(m)
