@@ -126,7 +126,7 @@ Public Class ExploreClass
       Else
         scanCD.status.Text = "Optimizing Data..." & spinner
       End If
-      ' xpre keeps the previous path so folders it shares with this one can skip the tree search.
+      ' xpre keeps the previous path so the leading folders it shares with this one can skip the tree search.
       xpre = xpost
       ' Drops the first character and ends the path with \, so \Music\Rock becomes Music\Rock\.
       xpost = Mid(dupeNode.InnerXml, 2) & "\"
@@ -172,7 +172,7 @@ Public Class ExploreClass
         ' Keeps the UI responsive so cancelTree can be set during the build.
         System.Windows.Forms.Application.DoEvents()
         ' insert this directory into the tree if it is not already there.
-        If TempDir <> "\\" AndAlso InStr(xpre, TempDir, CompareMethod.Binary) = 0 AndAlso Folders.Nodes.Find(TempDir, True).Length = 0 Then addNode(Folders, TempDirParent, TempDir, TempDirName)
+        If TempDir <> "\\" AndAlso InStr(xpre, Mid(TempDir, 2), CompareMethod.Binary) <> 1 AndAlso Folders.Nodes.Find(TempDir, True).Length = 0 Then addNode(Folders, TempDirParent, TempDir, TempDirName)
       Loop While Mid(TempDir, 2) <> xpost
       ' Checked only after a whole path is added, so no path is left half-built.
       If cancelTree Then Exit For

@@ -292,6 +292,8 @@ Partial Public Class main
                 End Try
             End If
 
+            ' A later pass that finds no hit writes no page, so the last page written holds the last hits.
+            If currentFoundCount = 0 And currentSearchPage > 1 Then Exit Do
             resultLines = Replace(resultLines, "_SearchText", HtmlText(findText))
             resultLines = Replace(resultLines, "_resultsData", savedResultsData)
             resultLines = Replace(resultLines, "_minPage", CStr((currentSearchPage * resultsPerPage) - resultsPerPage) + 1)

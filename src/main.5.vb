@@ -291,6 +291,8 @@ Partial Public Class main
                 Catch
                 End Try
             End If
+            ' A later pass that finds no hit writes no page, so the last page written holds the last hits.
+            If i = 0 And totalPage > 1 Then Exit Do
             ' Markers in header.htm are filled per page. resultData is already escaped HTML and is
             ' inserted as it is.
             CDXMLresults = Replace(CDXMLresults, "_SearchText", System.Security.SecurityElement.Escape(searchText))
@@ -306,8 +308,7 @@ Partial Public Class main
             End If
             FileOpen(1, Application.StartupPath & "\Results" & CStr(totalPage) & ".html", OpenMode.Output)
             Print(1, "<BODY>")
-            ' The not-found notice is added only when the first page is empty. Later empty pages
-            ' get just the header.
+            ' The not-found notice is added only when the first page is empty.
             If i = 0 And totalPage = 1 Then
                 ' Get not found notice
                 FileOpen(2, Application.StartupPath + "\notfound.htm", OpenMode.Input)

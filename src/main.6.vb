@@ -310,6 +310,8 @@ Public Sub StartSoundSurfing()
                 End Try
             End If
 
+            ' A later pass that finds no hit writes no page, so the last page written holds the last hits.
+            If partialHits = 0 And requestedPage > 1 Then Exit Do
             mainTemplate = Replace(mainTemplate, "_SearchText", WebUtility.HtmlEncode(SearchText))
             mainTemplate = Replace(mainTemplate, "_resultsData", SoundFilesResults)
 
@@ -328,8 +330,7 @@ Public Sub StartSoundSurfing()
             FileOpen(1, Application.StartupPath & "\Results" & requestedPage & ".html", OpenMode.Output)
             Print(1, "<BODY>")
 
-            ' The not-found text is appended only when the first page has no hits. Later empty
-            ' pages get just the header.
+            ' The not-found text is appended only when the first page has no hits.
             If partialHits = 0 And requestedPage = 1 Then
                 FileOpen(2, Application.StartupPath & "\notfound.htm", OpenMode.Input)
                 Do

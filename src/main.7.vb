@@ -280,6 +280,8 @@ Partial Public Class main
                 End Try
             End If
 
+            ' A later pass that finds no hit writes no page, so the last page written holds the last hits.
+            If resultSize = 0 And pageCounter > 1 Then Exit Do
             header = Replace(header, "_SearchText", System.Net.WebUtility.HtmlEncode(searchString))
 
             ' Index of the first result on this page, at rowsPerPage thumbnails a page. For example,

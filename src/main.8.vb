@@ -420,7 +420,7 @@ Partial Public Class main
                 ' Folder tags end in a separator that FilePath values lack, so "\Music\" is
                 ' matched as "\Music". The root tag "\" is handled separately because trimming it
                 ' would leave an empty string.
-                exploreNode = exploreXML.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePath='" + Microsoft.VisualBasic.Left(CStr(Folders.SelectedNode.Tag), (Len(Folders.SelectedNode.Tag)) - 1) + "']")
+                exploreNode = exploreXML.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePath=" + XPathLiteral(Microsoft.VisualBasic.Left(CStr(Folders.SelectedNode.Tag), (Len(Folders.SelectedNode.Tag)) - 1)) + "]")
             Else
                 exploreNode = exploreXML.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePath='\']")
             End If
@@ -519,7 +519,7 @@ Partial Public Class main
 
         Dim cdFound As Boolean
         If folderOnly <> "" Then
-            nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FilePath='" & CStr(folderOnly) & "']")
+            nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FilePath=" & XPathLiteral(CStr(folderOnly)) & "]")
         Else
             ' FileID is compared without quotes, so it is matched as a number.
             nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FileID=" & (tracked) & "]")

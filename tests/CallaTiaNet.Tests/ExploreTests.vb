@@ -18,7 +18,7 @@ Public Class ExploreTests
         Dim disc As New Catalogue With {.Title = "Family archive", .Label = "ARCHIVE_01"}
         disc.Add("\", "README.TXT", 10).Add("\PHOTOS", "BEACH.JPG", 20).Add("\PHOTOS\2006", "BEACH PARTY.JPG", 30) _
             .Add("\PHOTOS\2006", "SNOW.JPG", 40).Add("\PHOTOS\2006\SUMMER", "SUN.GIF", 50).Add("\MUSIC", "SONG.MP3", 60) _
-            .Save(data, "ARCHIVE.CDX")
+            .Add("\BACKUP\DOCS", "OLD.DOC", 70).Add("\DOCS", "NEW.DOC", 80).Add("\KID'S PHOTOS", "ZOO.JPG", 90).Save(data, "ARCHIVE.CDX")
         Ui.Shown.Clear()
         Ui.Run(Sub()
                    PickTheDisc()
@@ -50,7 +50,8 @@ Public Class ExploreTests
         Dim data = OpenDisc(m)
         Assert.Contains("upgraded", Ui.Shown(0))
         Assert.Contains("completed", Ui.Shown(1))
-        Dim expected = {"\=\", "\PHOTOS\=PHOTOS", "\PHOTOS\2006\=2006", "\PHOTOS\2006\SUMMER\=SUMMER", "\MUSIC\=MUSIC"}
+        Dim expected = {"\=\", "\PHOTOS\=PHOTOS", "\PHOTOS\2006\=2006", "\PHOTOS\2006\SUMMER\=SUMMER", "\MUSIC\=MUSIC",
+                          "\BACKUP\=BACKUP", "\BACKUP\DOCS\=DOCS", "\DOCS\=DOCS", "\KID'S PHOTOS\=KID'S PHOTOS"}
         Assert.Equal(expected, Ui.Run(Function() Tags(m.Folders.Nodes)))
         Assert.True(File.Exists(Path.Combine(data, "CDXML", "ARCHIVE.CDT")))
         Assert.Equal("Family archive", Ui.Run(Function() m.CDTitle.Text))
@@ -78,11 +79,13 @@ Public Class ExploreTests
     Public Sub AFolderListsExactlyItsFilesWithIcons()
         Dim m = Ui.MainForm()
         OpenDisc(m)
-        Dim listed = Ui.Run(Function()
-                                m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, "\\PHOTOS\2006")
+        Dim listed = Function(folder As String) Ui.Run(Function()
+                                m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, folder)
                                 Return m.Files.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "|" & i.SubItems(1).Text & "|" & i.ImageKey).ToArray()
                             End Function)
-        Assert.Equal({"BEACH PARTY.JPG|30|.JPG", "SNOW.JPG|40|.JPG"}, listed)
+        Assert.Equal({"BEACH PARTY.JPG|30|.JPG", "SNOW.JPG|40|.JPG"}, listed("\\PHOTOS\2006"))
+        Assert.Equal({"NEW.DOC|80|.DOC"}, listed("\\DOCS"))
+        Assert.Equal({"ZOO.JPG|90|.JPG"}, listed("\\KID'S PHOTOS"))
         Assert.NotNull(Ui.Run(Function() m.CDExplorerIcons.Images(".JPG")))
     End Sub
 
@@ -124,13 +127,15 @@ Public Class ExploreTests
         Assert.Equal("\PHOTOS\2006\SNOW.JPG", options.fullfilepath)
         Assert.Equal("ARCHIVE_01", options.volumeLabel.Text)
 
-        ' The result link of a search and the file menu reach the same prompt.
+        ' The result link of a search, the file menu and the folder menu reach the same prompt.
         Ui.Run(Sub()
-                   Ui.AnswerMessages(DialogResult.Cancel, 2)
+                   Ui.AnswerMessages(DialogResult.Cancel, 3)
                    Ui.ClickLink(m, "CDCommand||OpenCDFile=4*\*ARCHIVE.CDX")
                    m.OpenFileOptionsToolStripMenuItem.PerformClick()
+                   m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, "\\KID'S PHOTOS")
+                   m.OpenFolderToolStripMenuItem.PerformClick()
                End Sub)
-        Assert.Equal(3, Ui.Shown.Count)
+        Assert.Equal(4, Ui.Shown.Count)
         Assert.All(Ui.Shown, Sub(s) Assert.Contains("Family archive", s))
     End Sub
 

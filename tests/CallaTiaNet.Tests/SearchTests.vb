@@ -124,6 +124,20 @@ Public Class SearchTests
         Ui.Run(Sub() m.pb1.PerformClick())
         Assert.Equal(Links(Ui.StartupFile("Results1.html")), Links(Ui.StartupFile("ResultsCD.html")))
         Assert.DoesNotContain("CDCommand||PrevPage", Ui.StartupFile("ResultsCD.html"))
+
+        ' Hits that fill the pages exactly (60 files, 40 documents, 20 sounds in \OLD) leave no empty page.
+        Dim tunes As New Catalogue With {.Title = "Tunes"}
+        For i = 1 To 20 : tunes.Add("\OLD", "TUNE" & i & ".MP3") : Next
+        tunes.Save(data, "TUNES.CDX")
+        For Each full In {Tuple.Create(" All Files", 3), Tuple.Create(" Document Files", 2), Tuple.Create(" Sound Files", 1)}
+            Ui.Search(m, full.Item1, "old")
+            Assert.Equal(20, Hits("Results" & full.Item2 & ".html"))
+            Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Results" & (full.Item2 + 1) & ".html")))
+            Assert.DoesNotContain("GotoPage=" & (full.Item2 + 1), Ui.StartupFile("ResultsCD.html"))
+            Ui.Run(Sub() Ui.ClickLink(m, "CDCommand||GotoPage=" & full.Item2))
+            Ui.Run(Sub() Ui.ClickLink(m, "CDCommand||NextPage"))
+            Assert.Equal(Links(Ui.StartupFile("Results" & full.Item2 & ".html")), Links(Ui.StartupFile("ResultsCD.html")))
+        Next
     End Sub
 
     <Fact>
@@ -138,6 +152,14 @@ Public Class SearchTests
         Assert.Equal(16, Hits("Results1.html"))
         Assert.Equal(4, Hits("Results2.html"))
         Assert.Contains("Results <b>17</b> - <b>20</b>", Ui.StartupFile("Results2.html"))
+        ' 32 pictures fill two pages exactly: no empty third page.
+        Dim party As New Catalogue
+        For i = 1 To 12 : party.Add("\PARTY", "PARTY" & i & ".JPG", 10, "Y") : Next
+        party.Save(data, "PARTY.CDX")
+        Ui.Search(m, " Image Files", "jpg")
+        Assert.Equal(16, Hits("Results2.html"))
+        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "Results3.html")))
+        Assert.DoesNotContain("GotoPage=3", Ui.StartupFile("ResultsCD.html"))
     End Sub
 
     <Fact>
