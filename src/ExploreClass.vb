@@ -129,7 +129,8 @@ Public Class ExploreClass
       ' xpre keeps the previous path so the leading folders it shares with this one can skip the tree search.
       xpre = xpost
       ' Drops the first character and ends the path with \, so \Music\Rock becomes Music\Rock\.
-      xpost = Mid(dupeNode.InnerXml, 2) & "\"
+      ' InnerText gives the folder name itself, so R&B stays R&B rather than R&amp;B.
+      xpost = Mid(dupeNode.InnerText, 2) & "\"
 
       Dim TempDir As String = "\"
       Dim TempDirParent As String

@@ -3,7 +3,7 @@ Public Class Preferences
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", GetTrackNames.Checked)
-        If GetTrackNames.Checked = True And AudioServers.Items.Count > 0 Then
+        If GetTrackNames.Checked = True And AudioServers.SelectedItems.Count > 0 Then
             ' This index matches the position in m_sites, and loadAudioServers uses it to reselect
             ' the server on the next load.
             SaveSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", AudioServers.SelectedItems(0).Index)
@@ -78,11 +78,13 @@ Public Class Preferences
         Next
         Try
             AudioServers.Items(CInt(GetSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", "0"))).Selected = True
+            TheAudioServer.Text = AudioServers.SelectedItems(0).Tag
         Catch ex As Exception
             TheAudioServer.Text = ""
         End Try
         If m_sites.Count > 0 And AudioServers.SelectedItems.Count = 0 Then
             AudioServers.Items(0).Selected = True
+            TheAudioServer.Text = AudioServers.Items(0).Tag
         End If
     End Sub
 

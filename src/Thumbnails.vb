@@ -15,6 +15,8 @@ Public Class Thumbnails
             Dim LoadedImage As New Bitmap(filename)
             ' The thumbnail takes the PictureBox's current size, so the aspect ratio is not kept.
             newImage = LoadedImage.GetThumbnailImage(PictureBox1.Width, PictureBox1.Height, AddressOf ThumbNailAbort, Nothing)
+            ' The thumbnail is a copy, so the source is released and its file left unlocked.
+            LoadedImage.Dispose()
             PictureBox1.Image = newImage
             If outputfile <> "" Then
                 ' Always saved as GIF, whatever extension outputfile has.

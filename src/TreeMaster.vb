@@ -74,10 +74,14 @@ Public Class TreeMaster
         ' FileMode.Create overwrites any existing file at path.
         Dim xmlStream As New System.IO.FileStream(path, System.IO.FileMode.Create)
         Dim writer As New System.Xml.XmlTextWriter(xmlStream, Nothing)
-        xmlSerial.Serialize(writer, New TreeViewData(treeView))
-        ' The writer is closed before the stream so buffered XML is flushed to the file.
-        writer.Close()
-        xmlStream.Close()
+        Try
+            xmlSerial.Serialize(writer, New TreeViewData(treeView))
+        Finally
+            ' The writer is closed before the stream so buffered XML is flushed to the file, also
+            ' when serializing fails.
+            writer.Close()
+            xmlStream.Close()
+        End Try
         xmlStream = Nothing
     End Sub
 
@@ -88,10 +92,14 @@ Public Class TreeMaster
         Dim reader As New System.Xml.XmlTextReader(xmlStream)
         ' With no resolver, the reader fetches no external DTDs or entities named in the file.
         reader.XmlResolver = Nothing
-        Dim treeData As TreeViewData = CType(xmlSerial.Deserialize(reader), TreeViewData)
-        treeData.PopulateTree(treeView)
-        reader.Close()
-        xmlStream.Close()
+        Try
+            Dim treeData As TreeViewData = CType(xmlSerial.Deserialize(reader), TreeViewData)
+            treeData.PopulateTree(treeView)
+        Finally
+            ' Closed also when the file can't be read as a tree.
+            reader.Close()
+            xmlStream.Close()
+        End Try
         xmlStream = Nothing
     End Sub
 

@@ -108,6 +108,8 @@ Partial Public Class main
                 SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", CStr(Preferences.GetTrackNames.Checked))
                 Preferences.AudioServers.Text = "us.freedb.org"
                 Preferences.TheAudioServer.Text = "us.freedb.org"
+                ' Stored as Preferences stores it, so the next start has a server to look titles up on.
+                SaveSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", Preferences.TheAudioServer.Text)
             Else
                 Preferences.GetTrackNames.Checked = False
                 SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", CStr(Preferences.GetTrackNames.Checked))

@@ -144,10 +144,10 @@ Partial Public Class main
                     fileInfo.CDFilePath.Text = foundDoc("FilePath").InnerXml
                     fileInfo.filename.Text = "Track" & IIf(Len(FileID) = 1, "0", "") & FileID & ".CDA"
                 Else
-                    fileInfo.SourceFile.Text = foundDoc("FileName").InnerXml
-                    fileInfo.fullfilepath = foundDoc("FilePath").InnerXml & "\" & foundDoc("FileName").InnerXml
-                    fileInfo.CDFilePath.Text = foundDoc("FilePath").InnerXml
-                    fileInfo.filename.Text = foundDoc("FileName").InnerXml
+                    fileInfo.SourceFile.Text = foundDoc("FileName").InnerText
+                    fileInfo.fullfilepath = foundDoc("FilePath").InnerText & "\" & foundDoc("FileName").InnerText
+                    fileInfo.CDFilePath.Text = foundDoc("FilePath").InnerText
+                    fileInfo.filename.Text = foundDoc("FileName").InnerText
                 End If
 
                 foundDoc = CDXMLDoc.SelectSingleNode("/CallaTia/CDVolume/@VolumeLabel")
@@ -286,17 +286,17 @@ Partial Public Class main
         If SearchCMB.Text = " All Files" Then
             ' XPath contains() is case-sensitive. Because the term is upper-cased, only names and
             ' paths stored in upper case can match.
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Image Files" Then
             ' Extensions are compared exactly, in upper case with the leading dot.
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Sound Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.WAV' or FileExt='.MP3']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.WAV' or FileExt='.MP3']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Document Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.TXT' or FileExt='.DOC' or FileExt='.XLS']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FileExt='.TXT' or FileExt='.DOC' or FileExt='.XLS']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If myNodes.Count = 0 Then
             MsgBox("No folders/files located on the selected media title with the criteria of '" & LookingFor & "'", MsgBoxStyle.Information, "CallaTia.Net")
@@ -311,7 +311,7 @@ Partial Public Class main
 
         ' The tree lookup key is "\" plus the stored FilePath. It must equal a node's FullPath
         ' exactly.
-        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml)
+        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
         updateExplorerFiles()
 
         If Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml) Is Nothing Then
@@ -335,14 +335,13 @@ Partial Public Class main
                         End If
 
                         If InStr(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml, LookingFor) = 0 Then
-                            'move on to next 
-                            ExplorerFileIndex = ExplorerFileIndex + 1
+                            'move on to next; the top of the loop steps the index
                             fileFound = ""
                             Continue Do
                         End If
 
                         fileFound = myNodes.Item(CInt(ExplorerFileIndex))("FilePath").InnerXml & myNodes.Item(CInt(ExplorerFileIndex))("FileName").InnerXml
-                        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml)
+                        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
                         updateExplorerFiles()
                         Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml).Selected = True
                         Files.SelectedItems(0).EnsureVisible()
@@ -379,16 +378,16 @@ Partial Public Class main
         Find.Close()
         XMLFile.Close()
         If SearchCMB.Text = " All Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Image Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Sound Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.WAV' or FileExt='.MP3']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.WAV' or FileExt='.MP3']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If SearchCMB.Text = " Document Files" Then
-            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.TXT' or FileExt='.DOC' or FileExt='.XLS']" & "[FileName[contains(., """ & UCase(LookingFor) & """)] or FilePath[contains(., """ & UCase(LookingFor) & """)]]")
+            myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileExt='.TXT' or FileExt='.DOC' or FileExt='.XLS']" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
         End If
         If myNodes.Count = 0 Then
             MsgBox("No folders/files located on the selected media title with the criteria of '" & LookingFor & "'", MsgBoxStyle.Information, "CallaTia.Net")
@@ -399,7 +398,7 @@ Partial Public Class main
             ExplorerFileIndex = 0
         End If
 
-        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml)
+        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
         updateExplorerFiles()
 
         If Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml) Is Nothing Then
@@ -419,14 +418,13 @@ Partial Public Class main
                         End If
 
                         If InStr(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml, LookingFor) = 0 Then
-                            'move on to next 
-                            ExplorerFileIndex = ExplorerFileIndex + 1
+                            'move on to next; the top of the loop steps the index
                             fileFound = ""
                             Continue Do
                         End If
 
                         fileFound = myNodes.Item(CInt(ExplorerFileIndex))("FilePath").InnerXml & myNodes.Item(CInt(ExplorerFileIndex))("FileName").InnerXml
-                        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml)
+                        Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
                         updateExplorerFiles()
                         Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml).Selected = True
                         Files.SelectedItems(0).EnsureVisible()

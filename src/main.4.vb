@@ -54,7 +54,7 @@ Partial Public Class main
         currentFound = 0
 
         Dim currentSearchPage As Short = 0
-        Dim currentFileCount As Short = 1
+        Dim currentFileCount As Short = 0
 
         Dim currentFoundCount As Long = 0
 
@@ -62,10 +62,10 @@ Partial Public Class main
 
         currentMainXml = Dir(Me.CallaTiaPath & "\CDXML\" & "*.CDX", FileAttribute.Normal)
 
-        Do
+        Do While currentMainXml <> ""
             currentFileCount = currentFileCount + 1
             currentMainXml = Dir()
-        Loop Until currentMainXml = ""
+        Loop
 
         currentMainXml = Dir(Me.CallaTiaPath & "\CDXML\" & "*.CDX", FileAttribute.Normal)
 
@@ -106,9 +106,13 @@ Partial Public Class main
                     Dim decompress As New System.IO.Compression.DeflateStream(fs, _
                                         System.IO.Compression.CompressionMode.Decompress, False)
 
-                    tempXml.Load(decompress)
-                    decompress.Close()
-                    fs.Close()
+                    Try
+                        tempXml.Load(decompress)
+                    Finally
+                        ' Closed also when the file is not a catalogue.
+                        decompress.Close()
+                        fs.Close()
+                    End Try
 
 
                     If abortSearch = True Then
@@ -325,7 +329,7 @@ Partial Public Class main
             Catch
             End Try
 
-            searchTime = masterWatch.Elapsed.Seconds
+            searchTime = CInt(masterWatch.Elapsed.TotalSeconds)
 
             maxPageFound = currentSearchPage
 

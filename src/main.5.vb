@@ -54,14 +54,14 @@ Partial Public Class main
         discCount = 0
         totalPage = 0
         badEntry = False
-        relativeDisc = 1
-        ' Counts the .CDX files for the time estimate. relativeDisc starts at 1 and gains one per
-        ' file, so it ends as file count + 1.
+        relativeDisc = 0
+        ' Counts the .CDX files for the time estimate. relativeDisc starts at 0 and gains one per
+        ' file, so it ends as the file count.
         fileReader = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
-        Do
+        Do While fileReader <> ""
             relativeDisc = relativeDisc + 1
             fileReader = Dir()
-        Loop While fileReader <> ""
+        Loop
         ' The counting loop used up the Dir enumeration, so it is restarted here before the
         ' search.
         fileReader = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
@@ -110,10 +110,13 @@ Partial Public Class main
                     fileReader2 = New IO.FileStream(CallaTiaPath + "\CDXML\" + fileReader, IO.FileMode.Open, IO.FileAccess.Read)
                     streamReader = New IO.Compression.DeflateStream(fileReader2, CompressionMode.Decompress)
                     ' Load file into XML parser
-                    oXmlDoc.Load(streamReader)
-                    ' Close CDXML file
-                    streamReader.Close()
-                    fileReader2.Close()
+                    Try
+                        oXmlDoc.Load(streamReader)
+                    Finally
+                        ' Close CDXML file, also when it is not a catalogue
+                        streamReader.Close()
+                        fileReader2.Close()
+                    End Try
                     If abortSearch = True Then Exit Do
                     ' Get total file count on media
                     xmlElement = oXmlDoc.SelectSingleNode("/CallaTia/CDVolume/@TotalFiles")
@@ -127,7 +130,7 @@ Partial Public Class main
                     resultsList = oXmlDoc.SelectNodes("/CallaTia/CDVolume/FileInfo" & "[FileExt='.TXT' or" & _
                                            " FileExt='.DOC' or" & _
                                            " FileExt='.XLS'" & _
-                                           "][" & "FileName" & "[contains(." & ", " & Chr(34) & UCase(searchText) & Chr(34) & ")]" & " or FilePath" & "[contains(." & ", " & Chr(34) & UCase(searchText) & Chr(34) & ")]" & "]")
+                                           "][" & "FileName" & "[contains(." & ", " & XPathLiteral(UCase(searchText)) & ")]" & " or FilePath" & "[contains(." & ", " & XPathLiteral(UCase(searchText)) & ")]" & "]")
                     hitsBeforeDisc = gnPage
 
                     ' All of this disc's matches fall before the first result of the current page.
@@ -148,7 +151,7 @@ Partial Public Class main
                         elaspedTime.Text = CInt(stopWatch.Elapsed.TotalSeconds) & " seconds"
                         Try
                             ' Estimate is seconds per disc times discs left. For example, 10 s
-                            ' over 5 discs with 20 files gives 2 * (21 - 5) = 32 s. With no disc
+                            ' over 5 discs with 20 files gives 2 * (20 - 5) = 30 s. With no disc
                             ' counted yet the conversion fails and "0 seconds" is shown.
                             PendTime.Text = CInt(CSng(stopWatch.Elapsed.TotalSeconds.ToString / totalCDs) * (relativeDisc - totalCDs)) & " seconds"
                         Catch
@@ -328,8 +331,8 @@ Partial Public Class main
                 Kill(Application.StartupPath & "\Results" & CStr(totalPage + 1) & ".html")
             Catch
             End Try
-            ' Elapsed.Seconds is the 0–59 seconds component, not TotalSeconds.
-            searchTime = stopWatch.Elapsed.Seconds
+            ' The whole search time in seconds, minutes included.
+            searchTime = CInt(stopWatch.Elapsed.TotalSeconds)
             maxPageFound = totalPage
 
             currentPage = currentPage + 1

@@ -55,13 +55,13 @@ Public Sub StartSoundSurfing()
         Dim FName As String
 
 
-        Dim currentCount As Short = 1
+        Dim currentCount As Short = 0
 
 
         ' Dir keeps one shared enumeration state. This pass only counts the CDX files, and the Dir
         ' call with the pattern below restarts it. Any other Dir call made during the scan would
-        ' reset the listing. currentCount starts at 1, so it ends one above the file count, and it
-        ' is a Short.
+        ' reset the listing. currentCount starts at 0, so it ends as the file count, and it is a
+        ' Short.
         FName = Dir(CallaTiaPath & "\CDXML\" & "*.CDX")
 
         Do While FName <> ""
@@ -135,9 +135,13 @@ Public Sub StartSoundSurfing()
                     fs = New FileStream(CallaTiaPath & "\CDXML\" & FName, FileMode.Open, FileAccess.Read)
                     fComp = New DeflateStream(fs, CompressionMode.Decompress, False)
 
-                    xmlDoc.Load(fComp)
-                    fComp.Close()
-                    fs.Close()
+                    Try
+                        xmlDoc.Load(fComp)
+                    Finally
+                        ' Closed also when the file is not a catalogue.
+                        fComp.Close()
+                        fs.Close()
+                    End Try
 
                     If abortSearch = True Then Exit Do
 
@@ -156,7 +160,7 @@ Public Sub StartSoundSurfing()
                     End If
                     ' XPath contains() is case-sensitive, so the search term is upper-cased before
                     ' the match. The extension test matches only these exact upper-case values.
-                    scanNodeList = xmlDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FileExt='.WAV' or FileExt='.MP3' or FileExt='.CDA'][FileName[contains(., """ & UCase(SearchText) & """)] or FilePath[contains(., """ & UCase(SearchText) & """)]]")
+                    scanNodeList = xmlDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FileExt='.WAV' or FileExt='.MP3' or FileExt='.CDA'][FileName[contains(., " & XPathLiteral(UCase(SearchText)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(SearchText)) & ")]]")
                     hitsBeforeDisc = totalHits
 
 
@@ -353,7 +357,7 @@ Public Sub StartSoundSurfing()
             End Try
 
 
-            searchTime = stopWatchForTime.Elapsed.Seconds
+            searchTime = CInt(stopWatchForTime.Elapsed.TotalSeconds)
 
             maxPageFound = requestedPage
 

@@ -40,14 +40,14 @@ Partial Public Class main
         Dim searchPageCounter As Short = 0
         Dim pageCounter As Short = 0
         Dim Done As Boolean = False
-        Dim cdxfileCount As Short = 1
+        Dim cdxfileCount As Short = 0
 
         Dim filCDX As String = Dir(CallaTiaPath & "\CDXML\*.CDX")
 
-        Do
+        Do While filCDX <> ""
             cdxfileCount = cdxfileCount + 1
             filCDX = Dir()
-        Loop While filCDX <> ""
+        Loop
 
         filCDX = Dir(CallaTiaPath & "\CDXML\*.CDX")
 
@@ -101,9 +101,13 @@ Partial Public Class main
                     fsu = New FileStream(CallaTiaPath & "\CDXML\" & filCDX, FileMode.Open, FileAccess.Read)
                     DeflateStream1 = New System.IO.Compression.DeflateStream(fsu, System.IO.Compression.CompressionMode.Decompress, False)
 
-                    CallaTia2XMLDoc.Load(DeflateStream1)
-                    DeflateStream1.Close()
-                    fsu.Close()
+                    Try
+                        CallaTia2XMLDoc.Load(DeflateStream1)
+                    Finally
+                        ' Closed also when the file is not a catalogue.
+                        DeflateStream1.Close()
+                        fsu.Close()
+                    End Try
 
                     If abortSearch = True Then Exit Do
 
@@ -115,8 +119,8 @@ Partial Public Class main
                     If recCount = False Then totalDiscsScanned = totalDiscsScanned + 1 Else recCount = False
 
                     ' XPath 1.0 contains() is case-sensitive. The term is upper-cased before
-                    ' it is inserted between double quotes.
-                    recXML = CallaTia2XMLDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePreviewCd='Y'][FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG'][FileName[contains(., """ & UCase(searchString) & """)] or FilePath[contains(., """ & UCase(searchString) & """)]]")
+                    ' it is inserted as a quoted XPath literal.
+                    recXML = CallaTia2XMLDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePreviewCd='Y'][FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG'][FileName[contains(., " & XPathLiteral(UCase(searchString)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(searchString)) & ")]]")
                     hitsBeforeDisc = fileCount
 
                     ' Every match on this disc falls before row rs, so only the count is
@@ -313,7 +317,7 @@ Partial Public Class main
                 Kill(Application.StartupPath & "\Results" & (pageCounter + 1) & ".html")
             Catch
             End Try
-            searchTime = timer.Elapsed.Seconds
+            searchTime = CInt(timer.Elapsed.TotalSeconds)
             maxPageFound = pageCounter
             currentPage = currentPage + 1
             Thread.Sleep(50)

@@ -85,6 +85,12 @@ Partial Public Class main
             TotalMedia = 99999
         End If
         Dim TotalMediaSmall As String
+        ' Digit images left over from a longer count are cleared first.
+        dd1.Image = Nothing
+        dd2.Image = Nothing
+        dd3.Image = Nothing
+        dd4.Image = Nothing
+        dd5.Image = Nothing
         For digitPos = 1 To Len(CStr(TotalMedia))
             ' i is never assigned before this loop, so it starts at 0 and becomes the 1-based
             ' digit position.
@@ -92,8 +98,8 @@ Partial Public Class main
             TotalMediaSmall = Mid(CStr(TotalMedia), i, 1)
 
             ' This right-aligns the count into the five digit images. For 42, Len is 2, so "4"
-            ' goes to dd4 and "2" goes to dd5. Digit images to the left of the number are not
-            ' reset here.
+            ' goes to dd4 and "2" goes to dd5. Digit images to the left of the number stay
+            ' cleared.
             Select Case 5 - Len(CStr(TotalMedia)) + i
                 Case 1
                     dd1.Image = Digits.Images(CInt(TotalMediaSmall))
@@ -537,10 +543,10 @@ Partial Public Class main
                 cdfile.CDFilePath.Text = nodeFS("FilePath").InnerXml
                 cdfile.filename.Text = "Track" & IIf(Len(tracked) = 1, "0", "") & tracked & ".CDA"
             Else
-                cdfile.SourceFile.Text = nodeFS("FileName").InnerXml
-                cdfile.fullfilepath = nodeFS("FilePath").InnerXml + "\" & nodeFS("FileName").InnerXml
-                cdfile.CDFilePath.Text = nodeFS("FilePath").InnerXml
-                cdfile.filename.Text = nodeFS("FileName").InnerXml
+                cdfile.SourceFile.Text = nodeFS("FileName").InnerText
+                cdfile.fullfilepath = nodeFS("FilePath").InnerText + "\" & nodeFS("FileName").InnerText
+                cdfile.CDFilePath.Text = nodeFS("FilePath").InnerText
+                cdfile.filename.Text = nodeFS("FileName").InnerText
             End If
         End If
 

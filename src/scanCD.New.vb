@@ -23,8 +23,14 @@ Public Class scanCD
 
 
         ' checkIfDuplicateCd returns "ERROR_X" when the selected drive's volume label cannot be
-        ' read or no drive position matches, so nothing is scanned or written.
-        If dupeFilename = "ERROR_X" Then Exit Sub
+        ' read or no drive position matches, so nothing is scanned or written, and the dialog can
+        ' be used again.
+        If dupeFilename = "ERROR_X" Then
+            MsgBox("Unable to read the CD in the selected drive. Please check the drive and try again.")
+            StartScan.Enabled = True
+            Cancel.Enabled = True
+            Exit Sub
+        End If
         System.Windows.Forms.Application.DoEvents()
 
         Dim xmlExists As Boolean
@@ -169,6 +175,9 @@ GetAudioCDNameError:
         System.Windows.Forms.Application.DoEvents()
 
         xmlWriter = New XmlTextWriter(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename, Nothing)
+        ' A failed write closes the file and deletes it, so no half-written plain catalogue stays
+        ' under the .CDX name.
+        Try
         xmlWriter.WriteStartDocument()
 
         xmlWriter.WriteComment("Data Generated using CallaTia.Net Express")
@@ -390,6 +399,11 @@ contfileloop:
         xmlWriter.WriteEndDocument()
 
         xmlWriter.Close()
+        Catch
+            xmlWriter.Close()
+            Kill(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename)
+            Throw
+        End Try
 
         status2.Text = "Done"
         status.Text = ""
@@ -413,7 +427,12 @@ contfileloop:
         System.Windows.Forms.Application.DoEvents()
         Dim dsEncrypt As New DataSet
         dsEncrypt.ReadXml(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename)
-        FileCopy(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename, "C:\dev.xml")
+        ' The extra copy is not needed for the catalogue, so a drive root that can't be written
+        ' doesn't stop the scan.
+        Try
+            FileCopy(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename, "C:\dev.xml")
+        Catch
+        End Try
 
         ' The catalogue is re-saved as deflate data under an "ENC" prefix. Then the plain file is
         ' deleted, and the compressed one is copied back under the .CDX name. checkIfDuplicateCd
@@ -438,9 +457,11 @@ contfileloop:
         Me.Close()
     End Sub
     ''' <summary>
-    ''' The extension is matched anywhere in the name, so "A.JPG.TXT" also counts as an image.
+    ''' The extension is matched anywhere in the name, in any letter case, so "A.JPG.TXT" also
+    ''' counts as an image.
     ''' </summary>
     Private Function isImage(ByVal filename As String)
+        filename = UCase(filename)
         If InStr(filename, ".JPG") > 0 Then
             Return True
         ElseIf InStr(filename, ".GIF") > 0 Then
@@ -665,9 +686,15 @@ contfileloop:
 
                     CallaTiaDataStream = New System.IO.FileStream(main.CallaTiaPath & "\CDXML\" & folderFile, IO.FileMode.Open, IO.FileAccess.Read)
                     deCompStream = New System.IO.Compression.DeflateStream(CallaTiaDataStream, System.IO.Compression.CompressionMode.Decompress, False)
-                    xmldoc.Load(deCompStream)
-                    deCompStream.Close()
-                    CallaTiaDataStream.Close()
+                    ' A .CDX that is not a catalogue, such as one left by an aborted scan, is skipped.
+                    Try
+                        xmldoc.Load(deCompStream)
+                    Catch
+                        GoTo nextCatalogue
+                    Finally
+                        deCompStream.Close()
+                        CallaTiaDataStream.Close()
+                    End Try
 
                     Dim xNode As System.Xml.XmlNode
                     Dim xText As String
@@ -732,6 +759,7 @@ CheckDupeError:
                     End If
 
 
+nextCatalogue:
                     folderFile = Dir()
                     deCompStream = Nothing
                     CallaTiaDataStream = Nothing
@@ -747,7 +775,7 @@ exitfunction:
     End Function
 
     Private Sub scanCD_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        Me.Top = main.Height / 2 + Me.Height / 2
+        Me.Top = main.Height / 2 - Me.Height / 2
         Me.Left = main.Width / 2 - Me.Width / 2
     End Sub
     Private Sub Drivelist_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Drivelist.SelectedIndexChanged
@@ -768,8 +796,9 @@ exitfunction:
         initdrives()
     End Sub
     Private Sub DiscTitle_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DiscTitle.KeyUp
-        If e.KeyCode = Keys.Enter Then
-            ' Enter in the title box starts the scan just like the button.
+        If e.KeyCode = Keys.Enter AndAlso StartScan.Enabled Then
+            ' Enter in the title box starts the scan just like the button, and only when the
+            ' button could be pressed: not while a scan runs or when no drive is listed.
             StartScan_Click(sender, e)
         End If
     End Sub
