@@ -18,7 +18,8 @@ Public Class ExploreTests
         Dim disc As New Catalogue With {.Title = "Family archive", .Label = "ARCHIVE_01"}
         disc.Add("\", "README.TXT", 10).Add("\PHOTOS", "BEACH.JPG", 20).Add("\PHOTOS\2006", "BEACH PARTY.JPG", 30) _
             .Add("\PHOTOS\2006", "SNOW.JPG", 40).Add("\PHOTOS\2006\SUMMER", "SUN.GIF", 50).Add("\MUSIC", "SONG.MP3", 60) _
-            .Add("\BACKUP\DOCS", "OLD.DOC", 70).Add("\DOCS", "NEW.DOC", 80).Add("\KID'S PHOTOS", "ZOO.JPG", 90).Save(data, "ARCHIVE.CDX")
+            .Add("\BACKUP\DOCS", "OLD.DOC", 70).Add("\DOCS", "NEW.DOC", 80).Add("\KID'S PHOTOS", "ZOO.JPG", 90).Add("\R&B", "SOUL.MP3", 100) _
+            .Add("\PHOTOS", "OLD PHOTOS.TXT", 110).Save(data, "ARCHIVE.CDX")
         Ui.Shown.Clear()
         Ui.Run(Sub()
                    PickTheDisc()
@@ -51,7 +52,7 @@ Public Class ExploreTests
         Assert.Contains("upgraded", Ui.Shown(0))
         Assert.Contains("completed", Ui.Shown(1))
         Dim expected = {"\=\", "\PHOTOS\=PHOTOS", "\PHOTOS\2006\=2006", "\PHOTOS\2006\SUMMER\=SUMMER", "\MUSIC\=MUSIC",
-                          "\BACKUP\=BACKUP", "\BACKUP\DOCS\=DOCS", "\DOCS\=DOCS", "\KID'S PHOTOS\=KID'S PHOTOS"}
+                          "\BACKUP\=BACKUP", "\BACKUP\DOCS\=DOCS", "\DOCS\=DOCS", "\KID'S PHOTOS\=KID'S PHOTOS", "\R&B\=R&B"}
         Assert.Equal(expected, Ui.Run(Function() Tags(m.Folders.Nodes)))
         Assert.True(File.Exists(Path.Combine(data, "CDXML", "ARCHIVE.CDT")))
         Assert.Equal("Family archive", Ui.Run(Function() m.CDTitle.Text))
@@ -86,6 +87,7 @@ Public Class ExploreTests
         Assert.Equal({"BEACH PARTY.JPG|30|.JPG", "SNOW.JPG|40|.JPG"}, listed("\\PHOTOS\2006"))
         Assert.Equal({"NEW.DOC|80|.DOC"}, listed("\\DOCS"))
         Assert.Equal({"ZOO.JPG|90|.JPG"}, listed("\\KID'S PHOTOS"))
+        Assert.Equal({"SOUL.MP3|100|.MP3"}, listed("\\R&B"))
         Assert.NotNull(Ui.Run(Function() m.CDExplorerIcons.Images(".JPG")))
     End Sub
 
@@ -108,6 +110,30 @@ Public Class ExploreTests
         Assert.Equal("\PHOTOS\2006\BEACH PARTY.JPG", selected())
         Ui.Run(Sub() m.SearchButton.PerformClick())
         Assert.Equal("\PHOTOS\BEACH.JPG", selected())
+
+        ' A text found first in folder names: the first search shows the folder, the next one
+        ' steps over every file whose name lacks the text, one at a time, to the next match.
+        Ui.Run(Sub()
+                   m.SearchBox.Text = "photos"
+                   m.SearchButton.PerformClick()
+                   m.SearchButton.PerformClick()
+               End Sub)
+        Assert.Equal("\PHOTOS\OLD PHOTOS.TXT", selected())
+        ' The same inside one folder, from its menu.
+        Ui.Run(Sub()
+                   m.Folders.SelectedNode = m.getTreeNodeByText(m.Folders.Nodes, "\\PHOTOS")
+                   m.SearchFolderToolStripMenuItem.PerformClick()
+               End Sub)
+        Assert.Equal("\PHOTOS\OLD PHOTOS.TXT", selected())
+
+        ' A double quote in the text is searched for like any other character.
+        Ui.Shown.Clear()
+        Ui.Run(Sub()
+                   Ui.AnswerMessages(DialogResult.OK)
+                   m.SearchBox.Text = "say ""hi"
+                   m.SearchButton.PerformClick()
+               End Sub)
+        Assert.Contains("No folders/files", Ui.Shown(0))
     End Sub
 
     <Fact>

@@ -15,6 +15,14 @@ Public Class FoundationTests
         Assert.Contains("<b>3</b>", page)
         Assert.Contains("<b>9</b> MB", page)
         Assert.Contains("Total CDs: 2 / Total Files: 3", Ui.Run(Function() m.CDStats.Text))
+        ' The disc count in the digit images: 10, then 9 with no digit left over in front.
+        For i = 3 To 10 : Call New Catalogue().Add("\", "F.TXT").Save(data, "D" & i & ".CDX") : Next
+        Ui.Run(Sub() m.gotoHome())
+        Assert.NotNull(Ui.Run(Function() m.dd4.Image))
+        File.Delete(Path.Combine(data, "CDXML", "D10.CDX"))
+        Ui.Run(Sub() m.gotoHome())
+        Assert.Null(Ui.Run(Function() m.dd4.Image))
+        Assert.NotNull(Ui.Run(Function() m.dd5.Image))
     End Sub
 
 End Class

@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Reflection
 
 Public Class ManageTests
 
@@ -123,6 +124,18 @@ Public Class ManageTests
     <Fact>
     Public Sub AudioServersComeFromTheTrackTitleServiceAndAreSaved()
         Dim m = Ui.MainForm()
+        ' Yes at the first start's prompt enables the look-up and stores its server.
+        DeleteSetting("CallaTia.Net 2006", "Config", "GetAudioTracks")
+        Ui.Run(Sub()
+                   Ui.AnswerMessages(DialogResult.Yes)
+                   m.SearchCMB.Items.Clear()
+                   GetType(CallaTia.Net.main).GetMethod("Form1_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
+               End Sub)
+        Assert.Equal("True", GetSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", ""))
+        Assert.Equal("us.freedb.org", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
+
+        ' A saved server that the list no longer has falls back to the first one, address included.
+        SaveSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", "1")
         Dim servers As String() = Nothing
         Dim address As String = Nothing
         Ui.Run(Sub()
@@ -142,13 +155,35 @@ Public Class ManageTests
         Assert.Equal("True", GetSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", ""))
         Assert.Equal("0", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", ""))
         Assert.Equal("US.FREEDB.ORG", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
+
+        ' OK with no server selected keeps the saved one.
+        Dim failure As Exception = Nothing
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
+                                   If prefs Is Nothing Then Return False
+                                   prefs.AudioServers.SelectedItems.Clear()
+                                   Try
+                                       prefs.OK_Button.PerformClick()
+                                   Catch ex As Exception
+                                       failure = ex
+                                       prefs.Close()
+                                   End Try
+                                   Return True
+                               End Function)
+                   Ui.ClickLink(m, "CDCommand||OPTIONS")
+               End Sub)
+        Assert.Null(failure)
+        Assert.Equal("US.FREEDB.ORG", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
         SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", "False")
+        Ui.Run(Sub() CallaTia.Net.My.MyProject.Forms.Preferences.GetTrackNames.Checked = False)
     End Sub
 
     <Fact>
     Public Sub ScanDialogListsNoDriveHereAndCancelGoesHome()
         Dim m = Ui.MainForm()
         Dim startEnabled As Boolean = True
+        Dim failure As Exception = Nothing
         File.Delete(IO.Path.Combine(Application.StartupPath, "homepage.htm"))
         Ui.Run(Sub()
                    Ui.WhenOpen(Function(f)
@@ -156,13 +191,46 @@ Public Class ManageTests
                                    If scan Is Nothing Then Return False
                                    scan.Button6.PerformClick()
                                    startEnabled = scan.StartScan.Enabled
-                                   scan.Cancel.PerformClick()
+                                   ' Enter in the title box with no drive listed starts nothing.
+                                   Try
+                                       GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic) _
+                                           .Invoke(scan.DiscTitle, {New KeyEventArgs(Keys.Enter)})
+                                   Catch ex As Exception
+                                       failure = ex
+                                       scan.Close()
+                                   End Try
+                                   If scan.Visible Then scan.Cancel.PerformClick()
                                    Return True
                                End Function)
                    m.ToolStripButton5.PerformClick()
                End Sub)
         Assert.False(startEnabled)
+        Assert.Null(failure)
         Assert.True(File.Exists(IO.Path.Combine(Application.StartupPath, "homepage.htm")))
+    End Sub
+
+    <Fact>
+    Public Sub ScanSkipsAnUnreadableCatalogueAndTakesImagesInAnyCase()
+        Dim m = Ui.MainForm()
+        Dim data = Ui.FreshData(m)
+        Call New Catalogue().Add("\", "A.TXT").Save(data, "OTHER.CDX")
+        File.WriteAllText(IO.Path.Combine(data, "CDXML", "HALF.CDX"), "<CallaTia><CDVolume>")
+        Dim scanned = GetType(CallaTia.Net.scanCD)
+        Dim found = Ui.Run(Function()
+                               ' The duplicate check on the first drive of this machine, as if it were listed.
+                               Dim scan = CallaTia.Net.My.MyProject.Forms.scanCD
+                               scanned.GetField("drives", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(scan, DriveInfo.GetDrives())
+                               scan.driveIds.Items.Clear()
+                               scan.driveIds.Items.Add(1)
+                               scan.Drivelist.Items.Clear()
+                               scan.Drivelist.Items.Add("/: disc")
+                               scan.Drivelist.SelectedIndex = 0
+                               Return scanned.GetMethod("checkIfDuplicateCd", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(scan, Nothing)
+                           End Function)
+        Assert.Equal("", found)
+        Dim isImage = scanned.GetMethod("isImage", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Assert.True(isImage.Invoke(CallaTia.Net.My.MyProject.Forms.scanCD, {"beach.jpg"}))
+        Assert.False(isImage.Invoke(CallaTia.Net.My.MyProject.Forms.scanCD, {"notes.txt"}))
     End Sub
 
     <Fact>

@@ -87,6 +87,11 @@ Public Class SearchTests
         Ui.Search(m, " All Files", "zebra")
         Assert.Equal(0, Hits("Results1.html"))
         Assert.Contains("did not match", Ui.StartupFile("ResultsCD.html"))
+        ' A double quote in the text is searched for like any other character, in every mode.
+        For Each mode In {" Image Files", " Document Files", " Sound Files"}
+            Ui.Search(m, mode, "say ""hi")
+            Assert.Contains("did not match", Ui.StartupFile("ResultsCD.html"))
+        Next
     End Sub
 
     <Fact>
@@ -101,6 +106,9 @@ Public Class SearchTests
         For i = 1 To 40 : many.Add("\OLD", "REPORT" & (100 + i) & ".TXT") : Next
         many.Save(data, "MANY.CDX")
 
+        ' Documents are paged the same way: a page that fills inside a disc goes on from there.
+        Ui.Search(m, " Document Files", "report")
+        Dim docs = String.Join("", {1, 2, 3}.Select(Function(p) Ui.StartupFile("Results" & p & ".html")))
         Ui.Search(m, " All Files", "report")
         Assert.Equal(20, Hits("Results1.html"))
         Assert.Equal(20, Hits("Results2.html"))
@@ -108,6 +116,7 @@ Public Class SearchTests
         Dim all = String.Join("", {1, 2, 3}.Select(Function(p) Ui.StartupFile("Results" & p & ".html")))
         For i = 1 To 40
             Assert.Contains("REPORT" & (100 + i) & ".TXT", all)
+            Assert.Contains("REPORT" & (100 + i) & ".TXT", docs)
         Next
         Assert.Contains("CDCommand||GotoPage=3", Ui.StartupFile("ResultsCD.html"))
 
