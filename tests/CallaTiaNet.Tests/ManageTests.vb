@@ -17,6 +17,19 @@ Public Class ManageTests
                End Sub)
     End Sub
 
+    ''' <summary>Opens Preferences from the home page's command and hands the open dialog to act.</summary>
+    Private Shared Sub WithPreferences(ByVal m As CallaTia.Net.main, ByVal act As Action(Of CallaTia.Net.Preferences))
+        Ui.Run(Sub()
+                   Ui.WhenOpen(Function(f)
+                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
+                                   If prefs Is Nothing Then Return False
+                                   act(prefs)
+                                   Return True
+                               End Function)
+                   Ui.ClickLink(m, "CDCommand||OPTIONS")
+               End Sub)
+    End Sub
+
     Private Shared Sub SelectDisc(ByVal manage As CallaTia.Net.ManageCDs, ByVal title As String)
         Dim item = manage.CDTitles.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = title)
         item.Selected = True
@@ -138,18 +151,12 @@ Public Class ManageTests
         SaveSetting("CallaTia.Net 2006", "Config", "AudioTrackServer", "1")
         Dim servers As String() = Nothing
         Dim address As String = Nothing
-        Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
-                                   If prefs Is Nothing Then Return False
-                                   prefs.GetTrackNames.Checked = True
-                                   servers = prefs.AudioServers.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
-                                   address = prefs.TheAudioServer.Text
-                                   prefs.OK_Button.PerformClick()
-                                   Return True
-                               End Function)
-                   Ui.ClickLink(m, "CDCommand||OPTIONS")
-               End Sub)
+        WithPreferences(m, Sub(prefs)
+                               prefs.GetTrackNames.Checked = True
+                               servers = prefs.AudioServers.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+                               address = prefs.TheAudioServer.Text
+                               prefs.OK_Button.PerformClick()
+                           End Sub)
         Assert.Equal({"us.freedb.org"}, servers)
         Assert.Equal("http://us.freedb.org", address)
         Assert.Equal("True", GetSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", ""))
@@ -158,21 +165,15 @@ Public Class ManageTests
 
         ' OK with no server selected keeps the saved one.
         Dim failure As Exception = Nothing
-        Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
-                                   If prefs Is Nothing Then Return False
-                                   prefs.AudioServers.SelectedItems.Clear()
-                                   Try
-                                       prefs.OK_Button.PerformClick()
-                                   Catch ex As Exception
-                                       failure = ex
-                                       prefs.Close()
-                                   End Try
-                                   Return True
-                               End Function)
-                   Ui.ClickLink(m, "CDCommand||OPTIONS")
-               End Sub)
+        WithPreferences(m, Sub(prefs)
+                               prefs.AudioServers.SelectedItems.Clear()
+                               Try
+                                   prefs.OK_Button.PerformClick()
+                               Catch ex As Exception
+                                   failure = ex
+                                   prefs.Close()
+                               End Try
+                           End Sub)
         Assert.Null(failure)
         Assert.Equal("US.FREEDB.ORG", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
         SaveSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", "False")
