@@ -63,8 +63,11 @@ Public Module Ui
             Sub()
                 If busy Then Exit Sub
                 busy = True
+                ' A form whose Load handler calls DoEvents is handed on only once that handler has returned.
+                Dim loading = New StackTrace().GetFrames().Select(Function(s) s.GetMethod()).
+                    Where(Function(s) s.Name.EndsWith("_Load")).Select(Function(s) s.DeclaringType).ToList()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.Visible AndAlso handle(f) Then
+                    If f.Visible AndAlso Not loading.Contains(f.GetType()) AndAlso handle(f) Then
                         ticker.Stop()
                         Exit For
                     End If
