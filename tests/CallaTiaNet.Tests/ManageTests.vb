@@ -6,13 +6,10 @@ Public Class ManageTests
     ''' <summary>Opens Manage CDs from its button and hands the open dialog to act.</summary>
     Private Shared Sub WithManageCDs(ByVal m As CallaTia.Net.main, ByVal act As Action(Of CallaTia.Net.ManageCDs))
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim manage = TryCast(f, CallaTia.Net.ManageCDs)
-                                   If manage Is Nothing Then Return False
-                                   act(manage)
-                                   If manage.Visible Then manage.CancelBut.PerformClick()
-                                   Return True
-                               End Function)
+                   Ui.WhenOpen(Of CallaTia.Net.ManageCDs)(Sub(manage)
+                                                               act(manage)
+                                                               If manage.Visible Then manage.CancelBut.PerformClick()
+                                                           End Sub)
                    m.ToolStripButton9.PerformClick()
                End Sub)
     End Sub
@@ -20,12 +17,7 @@ Public Class ManageTests
     ''' <summary>Opens Preferences from the home page's command and hands the open dialog to act.</summary>
     Private Shared Sub WithPreferences(ByVal m As CallaTia.Net.main, ByVal act As Action(Of CallaTia.Net.Preferences))
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
-                                   If prefs Is Nothing Then Return False
-                                   act(prefs)
-                                   Return True
-                               End Function)
+                   Ui.WhenOpen(act)
                    Ui.ClickLink(m, "CDCommand||OPTIONS")
                End Sub)
     End Sub
@@ -118,13 +110,10 @@ Public Class ManageTests
         For i = 1 To 30 : many.Add("\", "LOG" & i & ".TXT") : Next
         many.Save(data, "LOGS.CDX")
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim prefs = TryCast(f, CallaTia.Net.Preferences)
-                                   If prefs Is Nothing Then Return False
-                                   prefs.MaxResults.SelectedItem = " 1 Page Maximum"
-                                   prefs.OK_Button.PerformClick()
-                                   Return True
-                               End Function)
+                   Ui.WhenOpen(Of CallaTia.Net.Preferences)(Sub(prefs)
+                                                                 prefs.MaxResults.SelectedItem = " 1 Page Maximum"
+                                                                 prefs.OK_Button.PerformClick()
+                                                             End Sub)
                    m.PreferencesToolStripMenuItem.PerformClick()
                End Sub)
         Assert.Equal("1", GetSetting("CallaTia.Net 2006", "Config", "MaxPage", ""))
@@ -187,22 +176,19 @@ Public Class ManageTests
         Dim failure As Exception = Nothing
         File.Delete(IO.Path.Combine(Application.StartupPath, "homepage.htm"))
         Ui.Run(Sub()
-                   Ui.WhenOpen(Function(f)
-                                   Dim scan = TryCast(f, CallaTia.Net.scanCD)
-                                   If scan Is Nothing Then Return False
-                                   scan.Button6.PerformClick()
-                                   startEnabled = scan.StartScan.Enabled
-                                   ' Enter in the title box with no drive listed starts nothing.
-                                   Try
-                                       GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic) _
-                                           .Invoke(scan.DiscTitle, {New KeyEventArgs(Keys.Enter)})
-                                   Catch ex As Exception
-                                       failure = ex
-                                       scan.Close()
-                                   End Try
-                                   If scan.Visible Then scan.Cancel.PerformClick()
-                                   Return True
-                               End Function)
+                   Ui.WhenOpen(Of CallaTia.Net.scanCD)(Sub(scan)
+                                                            scan.Button6.PerformClick()
+                                                            startEnabled = scan.StartScan.Enabled
+                                                            ' Enter in the title box with no drive listed starts nothing.
+                                                            Try
+                                                                GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic) _
+                                                                    .Invoke(scan.DiscTitle, {New KeyEventArgs(Keys.Enter)})
+                                                            Catch ex As Exception
+                                                                failure = ex
+                                                                scan.Close()
+                                                            End Try
+                                                            If scan.Visible Then scan.Cancel.PerformClick()
+                                                        End Sub)
                    m.ToolStripButton5.PerformClick()
                End Sub)
         Assert.False(startEnabled)

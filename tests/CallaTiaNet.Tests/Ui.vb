@@ -77,6 +77,16 @@ Public Module Ui
         ticker.Start()
     End Sub
 
+    ''' <summary>Hands the first open form of type T to act, as WhenOpen does.</summary>
+    Public Sub WhenOpen(Of T As Form)(ByVal act As Action(Of T))
+        WhenOpen(Function(f)
+                     Dim form = TryCast(f, T)
+                     If form Is Nothing Then Return False
+                     act(form)
+                     Return True
+                 End Function)
+    End Sub
+
     ''' <summary>The text a message box shows.</summary>
     Public Function MessageText(ByVal box As Form) As String
         For Each field As FieldInfo In box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
