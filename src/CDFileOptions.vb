@@ -13,7 +13,7 @@ Public Class CDFileOptions
         ' Opens the file with its associated program instead of running it directly.
         processS.UseShellExecute = True
         Try
-            Dim p As Process = Process.Start(processS)
+            Process.Start(processS)
             Me.Hide()
             Me.Close()
         Catch

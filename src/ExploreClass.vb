@@ -6,12 +6,10 @@ Imports System.Xml
 Public Class ExploreClass
 
   Public Shared cancelTree As Boolean
-  Private Shared textWriter As XmlTextWriter
 
   Public Shared Sub BuildTree(ByRef Folders As TreeView, Optional ByVal xmlNewDoc As XmlDocument = Nothing, Optional ByVal totalFolders As Long = 0)
     ' Xml document with contents of a path and file
     Dim xmlDoc As New XmlDocument
-    Dim col As New Collection
 
     ' Without xmlNewDoc the index is read from the stored file for browsing. With one, the call is
     ' part of a scan and progress goes to scanCD instead.
@@ -22,10 +20,9 @@ Public Class ExploreClass
     End If
 
     main.exploreXML = Nothing
-    textWriter = Nothing
     If xmlNewDoc Is Nothing Then
       Dim cdindex As New FileSearch()
-      cdindex.descryptCDXML(main.CallaTiaPath + "\CDXML\" + main.ExploreFile, xmlDoc)
+      cdindex.loadCDXML(main.CallaTiaPath + "\CDXML\" + main.ExploreFile, xmlDoc)
       cdindex = Nothing
     Else
       xmlDoc = xmlNewDoc
@@ -164,10 +161,6 @@ Public Class ExploreClass
         Catch
           TempDirName = ""
         End Try
-        Dim newNode() As TreeNode = Nothing
-        Dim tagKey As String = ""
-        tagKey = TempDirParent
-        tagKey = TempDir
         ' put a \ in the mix to be the tree root
         TempDir = "\" & TempDir
         ' Keeps the UI responsive so cancelTree can be set during the build.
@@ -208,8 +201,6 @@ Public Class ExploreClass
   Private Shared Function addNode(ByRef tree As TreeView, ByVal parent As String, ByVal newKey As String, ByVal newData As String) As Boolean
     Dim newNode As New System.Windows.Forms.TreeNode
     Dim treeNode As System.Windows.Forms.TreeNode = Nothing
-    Dim pNode As System.Windows.Forms.TreeNode = Nothing
-    Dim fNode As System.Windows.Forms.TreeNode = Nothing
     Try
       If tree.Nodes.Find(parent, False).Length > 0 Then
       ElseIf InStr(parent, treeNode.Tag, CompareMethod.Binary) > 0 Then
@@ -259,8 +250,6 @@ Public Class ExploreClass
   Private Shared Function addNode(ByRef tree As TreeNode, ByVal parent As String, ByVal newKey As String, ByVal newData As String) As Boolean
     Dim newNode As New System.Windows.Forms.TreeNode
     Dim treeNode As System.Windows.Forms.TreeNode = Nothing
-    Dim pNode As System.Windows.Forms.TreeNode = Nothing
-    Dim fNode As System.Windows.Forms.TreeNode = Nothing
     Try
       If tree.Nodes.Find(parent, False).Length > 0 Then
       ElseIf InStr(parent, treeNode.Tag, CompareMethod.Binary) > 0 Then

@@ -17,7 +17,6 @@ Public Class FileIconClass
   Private Const SHGFI_LARGEICON As Integer = &H0
 
   Public Const SHGFI_USEFILEATTRIBUTES As Long = &H10
-  Dim nIndex = 0
   Public Shared Sub getFileIcon(ByRef iconListView As ImageList, ByVal fileext As String)
     ' Icons are cached under the extension, so the shell is queried once per extension.
     If Not iconListView.Images.Item(fileext) Is Nothing Then Exit Sub

@@ -50,7 +50,7 @@ Public Class FileSearch
     ''' Loads one catalogue file into doc. A file that can't be read as a catalogue leaves doc
     ''' Nothing.
     ''' </summary>
-    Public Sub descryptCDXML(ByVal path As String, ByRef doc As XmlDocument)
+    Public Sub loadCDXML(ByVal path As String, ByRef doc As XmlDocument)
         Try
             Using file As New FileStream(path, FileMode.Open, FileAccess.Read)
                 Using inflate As New DeflateStream(file, CompressionMode.Decompress)

@@ -66,7 +66,7 @@ Public Class ManageCDs
 
             XMLDOC = New XmlDocument()
             SearchCDFile = New FileSearch()
-            SearchCDFile.descryptCDXML(main.CallaTiaPath & "\CDXML\" & tempDir(x), XMLDOC)
+            SearchCDFile.loadCDXML(main.CallaTiaPath & "\CDXML\" & tempDir(x), XMLDOC)
             SearchCDFile = Nothing
 
             li = New ListViewItem()
@@ -171,7 +171,7 @@ Public Class ManageCDs
         End If
     End Sub
 
-    Public Sub updateCXML(ByVal CallaTiaFilename As String, ByVal xpath As String, ByVal newValue As String)
+    Public Sub updateCDXML(ByVal CallaTiaFilename As String, ByVal xpath As String, ByVal newValue As String)
         Dim XMLDOC As XmlDocument
         Dim SearchCDFile As FileSearch
         XMLDOC = New XmlDocument()
@@ -179,7 +179,7 @@ Public Class ManageCDs
         SearchCDFile = New FileSearch()
         CDSET = New DataSet()
 
-        SearchCDFile.descryptCDXML(CallaTiaFilename, XMLDOC)
+        SearchCDFile.loadCDXML(CallaTiaFilename, XMLDOC)
         SearchCDFile = Nothing
 
         ' From here until the copy at the end, the file at this path holds uncompressed XML.
@@ -221,7 +221,7 @@ Public Class ManageCDs
 
     Private Sub RenameCD_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RenameCD.Click
         'update CDXML
-        updateCXML(main.CallaTiaPath & "\CDXML\" & CDTitles.SelectedItems(0).Tag, "//CallaTia/CDVolume/@GivenDiscTitle", SelectedCD.Text)
+        updateCDXML(main.CallaTiaPath & "\CDXML\" & CDTitles.SelectedItems(0).Tag, "//CallaTia/CDVolume/@GivenDiscTitle", SelectedCD.Text)
         loadCDList()
         initVisibleControls()
     End Sub

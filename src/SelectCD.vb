@@ -30,7 +30,7 @@ Public Class SelectCD
 
     Private Sub SelectCD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Shows and paints the form before the loop below reads and decrypts every scan file.
+        ' Shows and paints the form before the loop below reads every scan file.
         Me.Show()
         System.Windows.Forms.Application.DoEvents()
 
@@ -86,7 +86,7 @@ Public Class SelectCD
 
             Dim fs As FileSearch
             fs = New FileSearch
-            fs.descryptCDXML(main.CallaTiaPath & "\CDXML\" & MorePages(totalfiles), tempDoc)
+            fs.loadCDXML(main.CallaTiaPath & "\CDXML\" & MorePages(totalfiles), tempDoc)
             fs = Nothing
 
             Dim item As ListViewItem

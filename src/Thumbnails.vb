@@ -35,9 +35,8 @@ Public Class Thumbnails
 
     ' needed for the Image.getThumbnail method
     Public Shared Function ThumbNailAbort() As Boolean
-        ' bFlag defaults to False, so the abort callback never cancels.
-        Dim bFlag As Boolean
-        Return bFlag
+        ' The abort callback never cancels.
+        Return False
     End Function
 
 

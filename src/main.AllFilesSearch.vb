@@ -1,4 +1,4 @@
-Imports Freedb, System.Collections.Specialized.BitVector32, System.Net
+Imports Freedb, System.Net
 Imports System.Threading
 Imports System.IO
 Imports Microsoft.Win32
@@ -6,9 +6,7 @@ Imports System.Xml
 Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 
-Imports System.Threading.WaitHandle
 Imports System.Runtime.Remoting.Messaging
-Imports System.Windows.Forms.BindingMemberInfo
 
 Partial Public Class main
     Inherits System.Windows.Forms.Form
@@ -97,7 +95,7 @@ Partial Public Class main
 
             Dim tempXml As New XmlDocument
             tempXml.XmlResolver = Nothing
-            Dim gerres As XmlNodeList = Nothing
+            Dim foundNodes As XmlNodeList = Nothing
 
             If currentMainXml <> "" Then
                 Do
@@ -134,11 +132,11 @@ Partial Public Class main
                         OverPage = False
                     End If
 
-                    gerres = tempXml.SelectNodes("/CallaTia/CDVolume/FileInfo[FileName[contains(., " & XPathLiteral(UCase(findText)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(findText)) & ")]]")
+                    foundNodes = tempXml.SelectNodes("/CallaTia/CDVolume/FileInfo[FileName[contains(., " & XPathLiteral(UCase(findText)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(findText)) & ")]]")
                     hitsBeforeDisc = thisPageFiles
 
-                    If thisPageFiles + gerres.Count < startLoc Then
-                        thisPageFiles = thisPageFiles + gerres.Count
+                    If thisPageFiles + foundNodes.Count < startLoc Then
+                        thisPageFiles = thisPageFiles + foundNodes.Count
 
                         mediatitlenode = tempXml.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle")
                         Dim currentCDTitle As String = mediatitlenode.InnerXml
@@ -149,7 +147,7 @@ Partial Public Class main
                         Me.totalFileResults.Text = totalResults
                         Me.elaspedTime.Text = CInt(masterWatch.Elapsed.TotalSeconds) & " seconds"
                         Try
-                            Me.PendTime.Text = CInt(CSng(CDbl(masterWatch.Elapsed.TotalSeconds.ToString) / totalFilesScanned) * (currentFileCount - totalFilesScanned)) & " seconds"
+                            Me.PendTime.Text = CInt(CSng(masterWatch.Elapsed.TotalSeconds / totalFilesScanned) * (currentFileCount - totalFilesScanned)) & " seconds"
 
                         Catch
                             Me.PendTime.Text = "0 seconds"
@@ -158,10 +156,10 @@ Partial Public Class main
                         Me.totalDiscScans.Text = totalFilesScanned
                         Dim filesPerSec As String
 
-                        filesPerSec = CInt(CSng(totalFilesScanned / CDbl(masterWatch.Elapsed.TotalSeconds.ToString)))
+                        filesPerSec = CInt(CSng(totalFilesScanned / masterWatch.Elapsed.TotalSeconds))
 
                         If filesPerSec <> "0" Then
-                            Me.DiscPerSec.Text = CInt(CSng(totalFilesScanned / CDbl(masterWatch.Elapsed.TotalSeconds.ToString)))
+                            Me.DiscPerSec.Text = CInt(CSng(totalFilesScanned / masterWatch.Elapsed.TotalSeconds))
                         Else
                             Me.DiscPerSec.Text = "N/A"
                         End If
@@ -180,16 +178,16 @@ Partial Public Class main
 
                         Dim filesPerSec As String
 
-                        filesPerSec = CInt(CSng(totalFilesScanned / CDbl(masterWatch.Elapsed.TotalSeconds.ToString)))
+                        filesPerSec = CInt(CSng(totalFilesScanned / masterWatch.Elapsed.TotalSeconds))
 
                         If filesPerSec <> "0" Then
-                            Me.DiscPerSec.Text = CInt(CSng(totalFilesScanned / CDbl(masterWatch.Elapsed.TotalSeconds.ToString)))
+                            Me.DiscPerSec.Text = CInt(CSng(totalFilesScanned / masterWatch.Elapsed.TotalSeconds))
                         Else
                             Me.DiscPerSec.Text = "N/A"
                         End If
 
                         Try
-                            Me.PendTime.Text = CInt(CSng(CDbl(masterWatch.Elapsed.TotalSeconds.ToString) / totalFilesScanned) * (currentFileCount - totalFilesScanned)) & " seconds"
+                            Me.PendTime.Text = CInt(CSng(masterWatch.Elapsed.TotalSeconds / totalFilesScanned) * (currentFileCount - totalFilesScanned)) & " seconds"
 
                         Catch
                             Me.PendTime.Text = "0 seconds"
@@ -199,9 +197,9 @@ Partial Public Class main
 
                         Application.DoEvents()
 
-                        If thisPageFiles + gerres.Count >= startLoc And currentFoundCount <= resultsPerPage Then
+                        If thisPageFiles + foundNodes.Count >= startLoc And currentFoundCount <= resultsPerPage Then
 
-                            For Each datanode As XmlNode In gerres
+                            For Each datanode As XmlNode In foundNodes
 
                                 thisPageFiles = thisPageFiles + 1
 
@@ -257,13 +255,13 @@ Partial Public Class main
                             Next
                         Else
 
-                            thisPageFiles = thisPageFiles + gerres.Count
+                            thisPageFiles = thisPageFiles + foundNodes.Count
                             OverPage = False
                         End If
                     End If
 
                     mediatitlenode = Nothing
-                    gerres = Nothing
+                    foundNodes = Nothing
                     currentMainXml = Dir()
                     OverPage = False
 
@@ -307,7 +305,7 @@ Partial Public Class main
                 currentFound = currentFound + 1
             End If
 
-            FileOpen(1, Application.StartupPath & "\Results" & CInt(currentSearchPage) & ".html", OpenMode.Output)
+            FileOpen(1, Application.StartupPath & "\Results" & currentSearchPage & ".html", OpenMode.Output)
 
             Print(1, "<BODY>")
 

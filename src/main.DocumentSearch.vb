@@ -1,5 +1,4 @@
 Imports System.io
-Imports System.Data.SqlClient
 Imports System.Runtime.InteropServices
 Imports System.IO.Compression
 Imports System.Math
@@ -8,11 +7,9 @@ Partial Public Class main
     Inherits System.Windows.Forms.Form
 
     Public Sub StartDocSurfing()
-        Dim fileReader As String
-        Dim gnPage As Long
+        Dim cdxFile As String
+        Dim hitsSoFar As Long
         Dim hitsBeforeDisc As Long = 0
-        Dim dataOK As Boolean
-        Dim discTitle3 As String
         Dim totalPage As Short
         Dim badEntry As Boolean
         Dim CDXMLresults As String
@@ -23,7 +20,7 @@ Partial Public Class main
         Dim FilesProcessed As Integer
 
         Dim resultAdd As String
-        Dim currentPageH As Long
+        Dim firstHitOnPage As Long
 
         Dim discTitle1 As String
         Dim discTitle2 As String
@@ -44,27 +41,25 @@ Partial Public Class main
         totalCDs = 0
         CDXMLresults = ""
         resultData = ""
-        discTitle3 = ""
         stopWatch = New Stopwatch()
         stopWatch.Start()
         totalSearchResults = 0
         totalResults = 0
         i = 0
-        dataOK = False
         discCount = 0
         totalPage = 0
         badEntry = False
         relativeDisc = 0
         ' Counts the .CDX files for the time estimate. relativeDisc starts at 0 and gains one per
         ' file, so it ends as the file count.
-        fileReader = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
-        Do While fileReader <> ""
+        cdxFile = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
+        Do While cdxFile <> ""
             relativeDisc = relativeDisc + 1
-            fileReader = Dir()
+            cdxFile = Dir()
         Loop
         ' The counting loop used up the Dir enumeration, so it is restarted here before the
         ' search.
-        fileReader = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
+        cdxFile = Dir(CallaTiaPath & "\CDXML\" & "*.CDX", vbNormal)
         Try
             ' File numbers 1 and 2 may still be open from an aborted earlier search. The error
             ' raised when they are not open is ignored.
@@ -75,16 +70,16 @@ Partial Public Class main
             FileClose(2)
         Catch
         End Try
-        gnPage = 0
+        hitsSoFar = 0
         Do
             totalPage = totalPage + 1
             CDXMLresults = ""
             resultData = ""
             ' First result number on this page. For example, page 3 with 20 results per page gives
             ' (3*20+1)-20 = 41.
-            currentPageH = ((currentPage * resultsPerPage + 1) - resultsPerPage)
+            firstHitOnPage = ((currentPage * resultsPerPage + 1) - resultsPerPage)
             ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
-            gnPage = hitsBeforeDisc
+            hitsSoFar = hitsBeforeDisc
             i = 0
             ' Get header
 
@@ -97,25 +92,25 @@ Partial Public Class main
             FileClose(2)
 
             Dim oXmlDoc As XmlDocument
-            Dim fileReader2 As System.IO.FileStream
-            Dim streamReader As DeflateStream
+            Dim cdxStream As System.IO.FileStream
+            Dim inflater As DeflateStream
             Dim xmlElement As XmlNode
             Dim resultsList As XmlNodeList
 
             oXmlDoc = New XmlDocument()
             resultsList = Nothing
-            If fileReader <> "" Then
+            If cdxFile <> "" Then
                 Do
                     ' open CDXML file
-                    fileReader2 = New IO.FileStream(CallaTiaPath + "\CDXML\" + fileReader, IO.FileMode.Open, IO.FileAccess.Read)
-                    streamReader = New IO.Compression.DeflateStream(fileReader2, CompressionMode.Decompress)
+                    cdxStream = New IO.FileStream(CallaTiaPath + "\CDXML\" + cdxFile, IO.FileMode.Open, IO.FileAccess.Read)
+                    inflater = New IO.Compression.DeflateStream(cdxStream, CompressionMode.Decompress)
                     ' Load file into XML parser
                     Try
-                        oXmlDoc.Load(streamReader)
+                        oXmlDoc.Load(inflater)
                     Finally
                         ' Close CDXML file, also when it is not a catalogue
-                        streamReader.Close()
-                        fileReader2.Close()
+                        inflater.Close()
+                        cdxStream.Close()
                     End Try
                     If abortSearch = True Then Exit Do
                     ' Get total file count on media
@@ -131,13 +126,13 @@ Partial Public Class main
                                            " FileExt='.DOC' or" & _
                                            " FileExt='.XLS'" & _
                                            "][" & "FileName" & "[contains(." & ", " & XPathLiteral(UCase(searchText)) & ")]" & " or FilePath" & "[contains(." & ", " & XPathLiteral(UCase(searchText)) & ")]" & "]")
-                    hitsBeforeDisc = gnPage
+                    hitsBeforeDisc = hitsSoFar
 
                     ' All of this disc's matches fall before the first result of the current page.
-                    ' They are only counted into gnPage and the progress figures are refreshed.
-                    If (gnPage + resultsList.Count) < currentPageH Then
+                    ' They are only counted into hitsSoFar and the progress figures are refreshed.
+                    If (hitsSoFar + resultsList.Count) < firstHitOnPage Then
 
-                        gnPage = gnPage + resultsList.Count
+                        hitsSoFar = hitsSoFar + resultsList.Count
 
                         xmlElement = oXmlDoc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle")
                         discTitle1 = xmlElement.innerXml
@@ -153,7 +148,7 @@ Partial Public Class main
                             ' Estimate is seconds per disc times discs left. For example, 10 s
                             ' over 5 discs with 20 files gives 2 * (20 - 5) = 30 s. With no disc
                             ' counted yet the conversion fails and "0 seconds" is shown.
-                            PendTime.Text = CInt(CSng(stopWatch.Elapsed.TotalSeconds.ToString / totalCDs) * (relativeDisc - totalCDs)) & " seconds"
+                            PendTime.Text = CInt(CSng(stopWatch.Elapsed.TotalSeconds / totalCDs) * (relativeDisc - totalCDs)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
@@ -161,8 +156,8 @@ Partial Public Class main
 
                         ' Shows "N/A" when the rate rounds to 0, that is below half a disc per
                         ' second.
-                        If CStr(CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds.ToString))) <> "0" Then
-                            DiscPerSec.Text = CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds.ToString))
+                        If CStr(CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds))) <> "0" Then
+                            DiscPerSec.Text = CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds))
                         Else
                             DiscPerSec.Text = "N/A"
                         End If
@@ -181,28 +176,28 @@ Partial Public Class main
 
 
                         elaspedTime.Text = CInt(stopWatch.Elapsed.TotalSeconds) & " seconds"
-                        If CStr(CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds.ToString))) <> "0" Then
-                            DiscPerSec.Text = CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds.ToString))
+                        If CStr(CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds))) <> "0" Then
+                            DiscPerSec.Text = CInt(CSng(totalCDs / stopWatch.Elapsed.TotalSeconds))
                         Else
                             DiscPerSec.Text = "N/A"
                         End If
                         Try
-                            PendTime.Text = CInt(CSng(stopWatch.Elapsed.TotalSeconds.ToString / totalCDs) * (relativeDisc - totalCDs)) & " seconds"
+                            PendTime.Text = CInt(CSng(stopWatch.Elapsed.TotalSeconds / totalCDs) * (relativeDisc - totalCDs)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
                         totalDiscScans.Text = totalCDs
 
                         Application.DoEvents()
-                        If (gnPage + resultsList.Count) >= currentPageH And i <= resultsPerPage Then
+                        If (hitsSoFar + resultsList.Count) >= firstHitOnPage And i <= resultsPerPage Then
                             For Each xmlElement In resultsList
-                                gnPage = gnPage + 1
+                                hitsSoFar = hitsSoFar + 1
                                 ' Exit Do leaves the loop over files, not just this For Each, so
-                                ' fileReader still names this disc.
+                                ' cdxFile still names this disc.
                                 If abortSearch = True Then
                                     Exit Do
                                 End If
-                                If gnPage >= currentPageH And i <= resultsPerPage Then
+                                If hitsSoFar >= firstHitOnPage And i <= resultsPerPage Then
                                     totalResults = totalResults + 1
                                     ' The hit count is raised only in the loaded document. This
                                     ' method never writes it back to the .CDX file.
@@ -217,7 +212,7 @@ Partial Public Class main
                                     If xmlElement.Item("FileID") Is Nothing Then
                                         resultAdd = resultAdd & "<a class=" & Chr(34) & "l" & Chr(34) & " href=" & Chr(34) & "CDCommand||OldFormat=" & Chr(34) & ">" & System.Security.SecurityElement.Escape(xmlElement.Item("FileName").InnerText) & "</a>"
                                     Else
-                                        resultAdd = resultAdd & "<a class=" & Chr(34) & "l" & Chr(34) & " href=" & Chr(34) & "CDCommand||OpenCDFile=" & System.Security.SecurityElement.Escape(xmlElement.Item("FileID").InnerText & "*\*" & fileReader) & Chr(34) & ">" & System.Security.SecurityElement.Escape(xmlElement.Item("FileName").InnerText) & "</a>"
+                                        resultAdd = resultAdd & "<a class=" & Chr(34) & "l" & Chr(34) & " href=" & Chr(34) & "CDCommand||OpenCDFile=" & System.Security.SecurityElement.Escape(xmlElement.Item("FileID").InnerText & "*\*" & cdxFile) & Chr(34) & ">" & System.Security.SecurityElement.Escape(xmlElement.Item("FileName").InnerText) & "</a>"
                                     End If
                                     resultAdd = resultAdd & "<table cellSpacing=" & Chr(34) & "0" & Chr(34) & " cellPadding=" & Chr(34) & "0" & Chr(34) & " border=" & Chr(34) & "0" & Chr(34) & " id=" & Chr(34) & "table1" & Chr(34) & " width=" & Chr(34) & "780" & Chr(34) & ">"
 
@@ -243,7 +238,7 @@ Partial Public Class main
 
                                     i = i + 1
                                     ' The page is full. Leaving the file loop here keeps the
-                                    ' current .CDX as fileReader, so the next page resumes from
+                                    ' current .CDX as cdxFile, so the next page resumes from
                                     ' this disc.
                                     If i = resultsPerPage Then
 
@@ -253,7 +248,7 @@ Partial Public Class main
                                 End If
                             Next xmlElement
                         Else
-                            gnPage = gnPage + resultsList.Count
+                            hitsSoFar = hitsSoFar + resultsList.Count
                             multipageSearch = False
                         End If
                     End If
@@ -262,9 +257,9 @@ Partial Public Class main
                     xmlElement = Nothing
                     resultsList = Nothing
                     ' Advances to the next .CDX. An empty string ends the loop.
-                    fileReader = Dir()
+                    cdxFile = Dir()
                     multipageSearch = False
-                Loop Until fileReader = ""
+                Loop Until cdxFile = ""
                 oXmlDoc = Nothing
             End If
 
@@ -272,9 +267,9 @@ Partial Public Class main
             ' See if multipage search has finished
             If multipageSearch = False Then
                 ' Search each CDXML file until a file has been exhast or the results page is filled up
-                If i < resultsPerPage And fileReader <> "" Then
+                If i < resultsPerPage And cdxFile <> "" Then
                     ' Look in next CDXML file
-                    fileReader = Dir()
+                    cdxFile = Dir()
 
                 Else
                     multipageSearch = True
@@ -339,7 +334,7 @@ Partial Public Class main
             Threading.Thread.Sleep(50)
             totalSearchResults = totalResults
 
-        Loop Until badEntry = True Or (fileReader = "" Or abortSearch = True Or (currentPage - 1 = CallaTiaMaxPage And CallaTiaMaxPage <> 0))
+        Loop Until badEntry = True Or (cdxFile = "" Or abortSearch = True Or (currentPage - 1 = CallaTiaMaxPage And CallaTiaMaxPage <> 0))
         If discCount = 100 Then maxPageFound = 100
         ' Cleared so the next search is not stopped at once by a stale flag.
         abortSearch = False
@@ -352,11 +347,6 @@ Partial Public Class main
         gotoResultPage()
 
     End Sub
-#Region " Windows Form Designer generated code "
-
-
-
-#End Region
 
 
 End Class

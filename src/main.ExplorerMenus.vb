@@ -3,9 +3,8 @@ Partial Public Class main
 
     Private Sub DownloadLatestVersionToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DownloadLatestVersionToolStripMenuItem.Click
         Dim s As Int16 = MsgBox("CallaTia.Net will need to shutdown in order to download and install the current version." & vbCrLf & "Are you sure you want to do this?", MsgBoxStyle.YesNo, "CallaTia.Net")
-        ' 6 is the Yes result of a YesNo message box.
-        If s = 6 Then
-            Shell("explorer http://www.CallaTia.example/Download/Setup.exe", 2)
+        If s = vbYes Then
+            Shell("explorer http://www.CallaTia.example/Download/Setup.exe", AppWinStyle.MinimizedFocus)
             End
         End If
     End Sub
@@ -24,7 +23,7 @@ Partial Public Class main
 
         Try
             'This will start the program linked to the extension
-            Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(StartInfo)
+            System.Diagnostics.Process.Start(StartInfo)
         Catch
             MsgBox("This file is not associated with any windows application on your system.", MsgBoxStyle.Information)
         End Try
@@ -88,9 +87,8 @@ exit_sub:
         If goback = "\" Then goback = "\\"
 
         If Not initFileOption(fileOptions, Strings.Left(goback, Len(goback) - 1)) Then GoTo exit_sub
-        ' The quotes keep a path with spaces as one argument, and style 3 opens the window
-        ' maximized.
-        Shell("EXPLORER.EXE " & Chr(34) & fileOptions.CDFilePath.Text & Chr(34), 3)
+        ' The quotes keep a path with spaces as one argument.
+        Shell("EXPLORER.EXE " & Chr(34) & fileOptions.CDFilePath.Text & Chr(34), AppWinStyle.MaximizedFocus)
 exit_sub:
         fileOptions.Close()
         fileOptions = Nothing

@@ -18,7 +18,7 @@ Partial Public Class main
         fileSourcePath = "\homepage.html"
         fileDestPath = "\homepage.html"
 
-        Dim totaliso As Long
+        Dim totalMB As Long
         Dim totalcds As Long
         Dim totalfile As Long
 
@@ -46,7 +46,7 @@ Partial Public Class main
         Files.Items.Clear()
         Folders.Nodes.Clear()
 
-        totaliso = 0
+        totalMB = 0
         totalcds = 0
         totalfile = 0
 
@@ -62,7 +62,7 @@ Partial Public Class main
                 Dim CDXML As New XmlDocument
                 Dim nodeFS As XmlNode
                 Dim fs As New FileSearch
-                fs.descryptCDXML(CallaTiaPath + "\CDXML\" + fP, CDXML)
+                fs.loadCDXML(CallaTiaPath + "\CDXML\" + fP, CDXML)
                 fs = Nothing
                 ' A file that yields no document is not counted.
                 If CDXML Is Nothing Then
@@ -72,7 +72,7 @@ Partial Public Class main
                     ' Every counted file must carry the TotalFiles and TotalFileMB attributes.
                     totalfile = totalfile + CLng(nodeFS.InnerXml)
                     nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/@TotalFileMB")
-                    totaliso = totaliso + CLng(nodeFS.InnerXml)
+                    totalMB = totalMB + CLng(nodeFS.InnerXml)
                 End If
                 CDXML = Nothing
                 fP = Dir()
@@ -81,7 +81,7 @@ Partial Public Class main
 
         TotalMedia = totalcds
 
-        If Len(CStr(CInt(i))) > 5 Then
+        If Len(CStr(i)) > 5 Then
             TotalMedia = 99999
         End If
         Dim TotalMediaSmall As String
@@ -128,7 +128,7 @@ Partial Public Class main
             textline = LineInput(1)
             textline = textline.Replace("_HomeCDTotal", CStr(totalcds))
             textline = textline.Replace("_HomeCDFileTotal", CStr(totalfile))
-            textline = textline.Replace("_HomeCDFilesMB", CStr(totaliso))
+            textline = textline.Replace("_HomeCDFilesMB", CStr(totalMB))
             textline = textline.Replace("_version", Application.ProductVersion)
             Print(2, textline)
         Loop Until EOF(1)
@@ -136,7 +136,7 @@ Partial Public Class main
         FileClose(1)
         FileClose(2)
 
-        CDStats.Text = "Statistics: Total CDs: " + CStr(totalcds) + " / Total Files: " + CStr(totalfile) + " / Total Size of Data Scanned: " + CStr(totaliso) + "mb"
+        CDStats.Text = "Statistics: Total CDs: " + CStr(totalcds) + " / Total Files: " + CStr(totalfile) + " / Total Size of Data Scanned: " + CStr(totalMB) + "mb"
         status.Text = "CallaTia.Net 2006 Release Version " + Application.ProductVersion
 
         If My.Computer.Network.IsAvailable Then
@@ -262,9 +262,9 @@ Partial Public Class main
     End Sub
 
     Private Sub SearchBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SearchBox.KeyPress
-        ' Enter (char 13) must behave like the Search button, so keep this in step with
+        ' Enter must behave like the Search button, so keep this in step with
         ' SearchButton_Click_1.
-        If e.KeyChar = Convert.ToChar(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             If searchMode = "Explorer" Then
                 ExplorerFileIndex = ExplorerFileIndex + 1
                 initSearch()
@@ -459,13 +459,11 @@ Partial Public Class main
             If CDExplorerIcons.Images(exploreCallaTiaNode("FileExt").InnerXml) Is Nothing Then FileIconClass.getFileIcon(CDExplorerIcons, exploreCallaTiaNode("FileExt").InnerXml)
             exploreListItem.ImageKey = exploreCallaTiaNode("FileExt").InnerXml
             exploreListItem = Nothing
-            exploreListItem = Nothing
 
         Next
 
         exploreUncompressed = Nothing
         exploreCD = Nothing
-        exploreUncompressed = Nothing
         exploreCallaTiaNode = Nothing
 
     End Sub
@@ -486,7 +484,7 @@ Partial Public Class main
             StartInfo.FileName = StrFileName
             StartInfo.UseShellExecute = True
             Try
-                Dim myprocess As System.Diagnostics.Process = System.Diagnostics.Process.Start(StartInfo)
+                System.Diagnostics.Process.Start(StartInfo)
             Catch
                 MsgBox("This file is not associated with any windows application on your system.", MsgBoxStyle.Information)
             End Try
@@ -517,7 +515,7 @@ Partial Public Class main
 
         Dim CDXML As New XmlDocument
         fs = New FileSearch
-        fs.descryptCDXML(CallaTiaPath + "\CDXML\" + cdxmlfile, CDXML)
+        fs.loadCDXML(CallaTiaPath + "\CDXML\" + cdxmlfile, CDXML)
         fs = Nothing
 
         Dim nodeFS As XmlNode
@@ -525,7 +523,7 @@ Partial Public Class main
 
         Dim cdFound As Boolean
         If folderOnly <> "" Then
-            nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FilePath=" & XPathLiteral(CStr(folderOnly)) & "]")
+            nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FilePath=" & XPathLiteral(folderOnly) & "]")
         Else
             ' FileID is compared without quotes, so it is matched as a number.
             nodeFS = CDXML.SelectSingleNode("/CallaTia/CDVolume/FileInfo[FileID=" & (tracked) & "]")
@@ -578,7 +576,7 @@ Partial Public Class main
             For Each drive In drives
                 If drive.DriveType = DriveType.CDRom Then
                     Try
-                        ChDir((drive.RootDirectory.Name))
+                        ChDir(drive.RootDirectory.Name)
                         If selectCD_AudioCD <> "" Then
                             Dim CDRipper As New Ripper.CDDrive
                             If CDRipper.Open(CChar(Microsoft.VisualBasic.Left(drive.RootDirectory.Name, 1))) Then
@@ -636,11 +634,10 @@ Partial Public Class main
                 Return True
             End If
 
-            ' OK returns 1 and rescans every drive. Cancel ends the loop, and the function returns
-            ' False.
+            ' OK rescans every drive. Cancel ends the loop, and the function returns False.
             applyNextCD = MsgBox("Please insert the CD labeled " + cdfile.GivenLabel.Text + " and hit OK", MsgBoxStyle.OkCancel)
 
-        Loop While applyNextCD = 1
+        Loop While applyNextCD = vbOK
 
     End Function
 

@@ -51,14 +51,14 @@ Partial Public Class main
 
         filCDX = Dir(CallaTiaPath & "\CDXML\*.CDX")
 
-        Dim DeflateStream1 As System.IO.Compression.DeflateStream
-        Dim fsu As FileStream
-        Dim rs As Long
+        Dim inflater As System.IO.Compression.DeflateStream
+        Dim cdxStream As FileStream
+        Dim firstRowOnPage As Long
         Dim CallaTia2XMLDoc As XmlDocument
         Dim summaryXML As XmlNode
         Dim recXML As XmlNodeList
         Dim thumbpath As String
-        Dim indentquery As String
+        Dim thumbnailCell As String
         Dim fileCount As Long
         Dim hitsBeforeDisc As Long = 0
 
@@ -81,7 +81,7 @@ Partial Public Class main
             pictureGallery = ""
             ' First result row of this page. For example, currentPage 3 with rowsPerPage 20
             ' gives 41.
-            rs = (currentPage * rowsPerPage) + 1 - rowsPerPage
+            firstRowOnPage = (currentPage * rowsPerPage) + 1 - rowsPerPage
             ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
             fileCount = hitsBeforeDisc
             resultSize = 0
@@ -98,15 +98,15 @@ Partial Public Class main
 
             If filCDX <> "" Then
                 Do
-                    fsu = New FileStream(CallaTiaPath & "\CDXML\" & filCDX, FileMode.Open, FileAccess.Read)
-                    DeflateStream1 = New System.IO.Compression.DeflateStream(fsu, System.IO.Compression.CompressionMode.Decompress, False)
+                    cdxStream = New FileStream(CallaTiaPath & "\CDXML\" & filCDX, FileMode.Open, FileAccess.Read)
+                    inflater = New System.IO.Compression.DeflateStream(cdxStream, System.IO.Compression.CompressionMode.Decompress, False)
 
                     Try
-                        CallaTia2XMLDoc.Load(DeflateStream1)
+                        CallaTia2XMLDoc.Load(inflater)
                     Finally
                         ' Closed also when the file is not a catalogue.
-                        DeflateStream1.Close()
-                        fsu.Close()
+                        inflater.Close()
+                        cdxStream.Close()
                     End Try
 
                     If abortSearch = True Then Exit Do
@@ -123,9 +123,9 @@ Partial Public Class main
                     recXML = CallaTia2XMLDoc.SelectNodes("/CallaTia/CDVolume/FileInfo[FilePreviewCd='Y'][FileExt='.BMP' or FileExt='.GIF' or FileExt='.JPG'][FileName[contains(., " & XPathLiteral(UCase(searchString)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(searchString)) & ")]]")
                     hitsBeforeDisc = fileCount
 
-                    ' Every match on this disc falls before row rs, so only the count is
+                    ' Every match on this disc falls before row firstRowOnPage, so only the count is
                     ' carried forward and no result nodes are visited.
-                    If fileCount + recXML.Count < rs Then
+                    If fileCount + recXML.Count < firstRowOnPage Then
                         fileCount = fileCount + recXML.Count 'Jump loop by result count
                         summaryXML = CallaTia2XMLDoc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle")
 
@@ -143,13 +143,13 @@ Partial Public Class main
                             ' For example, 10 s over 5 discs with 25 counted gives 2 × 20 = 40
                             ' s. With no disc scanned, the division gives infinity, CInt
                             ' throws, and the Catch shows 0 seconds.
-                            PendTime.Text = CInt(CSng(timer.Elapsed.TotalSeconds.ToString / totalDiscsScanned) * (cdxfileCount - totalDiscsScanned)) & " seconds"
+                            PendTime.Text = CInt(CSng(timer.Elapsed.TotalSeconds / totalDiscsScanned) * (cdxfileCount - totalDiscsScanned)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
                         totalDiscScans.Text = totalDiscsScanned
-                        If CStr(CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds.ToString))) <> "0" Then
-                            DiscPerSec.Text = CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds.ToString))
+                        If CStr(CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds))) <> "0" Then
+                            DiscPerSec.Text = CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds))
                         Else
                             DiscPerSec.Text = "N/A"
                         End If
@@ -169,64 +169,64 @@ Partial Public Class main
                         totalFileResults.Text = totalResults
 
                         elaspedTime.Text = CInt(timer.Elapsed.TotalSeconds) & " seconds"
-                        If CStr(CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds.ToString))) <> "0" Then
-                            DiscPerSec.Text = CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds.ToString))
+                        If CStr(CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds))) <> "0" Then
+                            DiscPerSec.Text = CInt(CSng(totalDiscsScanned / timer.Elapsed.TotalSeconds))
                         Else
                             DiscPerSec.Text = "N/A"
                         End If
                         Try
-                            PendTime.Text = CInt(CSng(timer.Elapsed.TotalSeconds.ToString / totalDiscsScanned) * (cdxfileCount - totalDiscsScanned)) & " seconds"
+                            PendTime.Text = CInt(CSng(timer.Elapsed.TotalSeconds / totalDiscsScanned) * (cdxfileCount - totalDiscsScanned)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
                         totalDiscScans.Text = totalDiscsScanned
                         Application.DoEvents()
 
-                        If fileCount + recXML.Count >= rs And resultSize <= rowsPerPage Then
+                        If fileCount + recXML.Count >= firstRowOnPage And resultSize <= rowsPerPage Then
 
                             'get just what we need
                             For Each summaryXML In recXML
                                 fileCount = fileCount + 1
                                 If abortSearch = True Then Exit Do
-                                If fileCount >= rs And resultSize <= rowsPerPage Then
+                                If fileCount >= firstRowOnPage And resultSize <= rowsPerPage Then
                                     totalResults = totalResults + 1
                                     resultsOnPage = resultsOnPage + 1
 
                                     summaryXML("FileHits").InnerXml = CLng(summaryXML("FileHits").InnerXml) + 1
 
-                                    indentquery = ""
+                                    thumbnailCell = ""
                                     ' Because resultsOnPage starts at 5, the first thumbnail
                                     ' opens a table. After that, a new table starts every
                                     ' fourth result, matching the closes at resultSize 4, 8,
                                     ' 12 and 16.
                                     If resultsOnPage >= 5 Then
-                                        indentquery = "<br><table cellSpacing=""0"" cellPadding=""2"" width=""100%"" align=""center"" border=""0"" id=""table1""><tr>"
+                                        thumbnailCell = "<br><table cellSpacing=""0"" cellPadding=""2"" width=""100%"" align=""center"" border=""0"" id=""table1""><tr>"
                                         resultsOnPage = 1
                                     End If
-                                    indentquery = indentquery & "<td style=""color: #000; font-family: arial,sans-serif; padding-bottom: 1px"" vAlign=""top"" align=""middle"" width=""23%"">"
-                                    indentquery = indentquery & "<p style=""margin-top: 0; margin-bottom: 0"">"
+                                    thumbnailCell = thumbnailCell & "<td style=""color: #000; font-family: arial,sans-serif; padding-bottom: 1px"" vAlign=""top"" align=""middle"" width=""23%"">"
+                                    thumbnailCell = thumbnailCell & "<p style=""margin-top: 0; margin-bottom: 0"">"
                                     If summaryXML("FileID") Is Nothing Then
-                                        indentquery = indentquery & "<a class=""l"" href=""CDCommand||OldFormat=""" & ">"
+                                        thumbnailCell = thumbnailCell & "<a class=""l"" href=""CDCommand||OldFormat=""" & ">"
                                     Else
                                         ' The FileID and the index file name are joined by
                                         ' "*\*" inside the command link.
-                                        indentquery = indentquery & "<a class=""l"" href=""CDCommand||OpenCDFile=" & summaryXML("FileID").InnerXml & "*\*" & filCDX & """>"
+                                        thumbnailCell = thumbnailCell & "<a class=""l"" href=""CDCommand||OpenCDFile=" & summaryXML("FileID").InnerXml & "*\*" & filCDX & """>"
                                     End If
-                                    indentquery = indentquery & "<img src=""_ThumbPath""></a></p>"
-                                    indentquery = indentquery & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1"">_FileName</font></p>"
-                                    indentquery = indentquery & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1"">"
-                                    indentquery = indentquery & "_fileSize bytes&nbsp;-&nbsp;_fileExt<br>"
-                                    indentquery = indentquery & "<font color=""#008000"">_filePath</font></font></td>"
+                                    thumbnailCell = thumbnailCell & "<img src=""_ThumbPath""></a></p>"
+                                    thumbnailCell = thumbnailCell & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1"">_FileName</font></p>"
+                                    thumbnailCell = thumbnailCell & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1"">"
+                                    thumbnailCell = thumbnailCell & "_fileSize bytes&nbsp;-&nbsp;_fileExt<br>"
+                                    thumbnailCell = thumbnailCell & "<font color=""#008000"">_filePath</font></font></td>"
 
                                     'replace to our needs
-                                    indentquery = Replace(indentquery, "_CDTitle", discTitle)
-                                    indentquery = Replace(indentquery, "_fileSize", System.Net.WebUtility.HtmlEncode(summaryXML("FileSize").InnerText))
-                                    indentquery = Replace(indentquery, "_fileExt", System.Net.WebUtility.HtmlEncode(summaryXML("FileExt").InnerText))
+                                    thumbnailCell = Replace(thumbnailCell, "_CDTitle", discTitle)
+                                    thumbnailCell = Replace(thumbnailCell, "_fileSize", System.Net.WebUtility.HtmlEncode(summaryXML("FileSize").InnerText))
+                                    thumbnailCell = Replace(thumbnailCell, "_fileExt", System.Net.WebUtility.HtmlEncode(summaryXML("FileExt").InnerText))
                                     ' Only the last 15 characters of the path are shown, after
                                     ' "\...".
-                                    indentquery = Replace(indentquery, "_filePath", System.Net.WebUtility.HtmlEncode("\..." & Strings.Right(summaryXML("FilePath").InnerText, 15)))
-                                    indentquery = Replace(indentquery, "_FileDate", System.Net.WebUtility.HtmlEncode(summaryXML("FileCreationTime").InnerText))
-                                    indentquery = Replace(indentquery, "_FileName", System.Net.WebUtility.HtmlEncode(summaryXML("FileName").InnerText))
+                                    thumbnailCell = Replace(thumbnailCell, "_filePath", System.Net.WebUtility.HtmlEncode("\..." & Strings.Right(summaryXML("FilePath").InnerText, 15)))
+                                    thumbnailCell = Replace(thumbnailCell, "_FileDate", System.Net.WebUtility.HtmlEncode(summaryXML("FileCreationTime").InnerText))
+                                    thumbnailCell = Replace(thumbnailCell, "_FileName", System.Net.WebUtility.HtmlEncode(summaryXML("FileName").InnerText))
                                     ' Thumbnails sit in a folder named after the index file
                                     ' without ".CDX", with "\" in the path turned into "-".
                                     ' For example, DISC1.CDX, "\PICS\", ".JPG" and "CAT.JPG"
@@ -234,14 +234,14 @@ Partial Public Class main
                                     ' with no dot makes the Left length -1, which throws.
                                     thumbpath = CallaTiaPath & "\CDXML\" & Strings.Left(filCDX, Len(filCDX) - 4) & "\" & Replace(Mid(summaryXML("FilePath").InnerText, 1), "\", "-") & "_callaTia_" & Mid(summaryXML("FileExt").InnerText, 2) & "-callaTia_" & Strings.Left(summaryXML("FileName").InnerText, InStrRev(summaryXML("FileName").InnerText, ".") - 1) & ".gif"
 
-                                    indentquery = Replace(indentquery, "_ThumbPath", System.Net.WebUtility.HtmlEncode(thumbpath))
+                                    thumbnailCell = Replace(thumbnailCell, "_ThumbPath", System.Net.WebUtility.HtmlEncode(thumbpath))
 
                                     resultSize = resultSize + 1
                                     If resultSize = 4 Or resultSize = 8 Or resultSize = 12 Or resultSize = 16 Then
-                                        indentquery = indentquery & "</tr></table><br><table>"
+                                        thumbnailCell = thumbnailCell & "</tr></table><br><table>"
                                     End If
 
-                                    pictureGallery = pictureGallery & indentquery
+                                    pictureGallery = pictureGallery & thumbnailCell
 
                                     If resultSize = rowsPerPage Then Exit Do
 
@@ -362,14 +362,14 @@ Partial Public Class main
             Do
                 Dim CallaTia2XMLDoc As XmlDocument = New XmlDocument
                 Dim myFileSearch As FileSearch = New FileSearch
-                myFileSearch.descryptCDXML(CallaTiaPath & "\CDXML\" & fA, CallaTia2XMLDoc)
+                myFileSearch.loadCDXML(CallaTiaPath & "\CDXML\" & fA, CallaTia2XMLDoc)
                 myFileSearch = Nothing
 
-                Dim serverXML As XmlNode = CallaTia2XMLDoc.SelectSingleNode("/CallaTia/CDVolume/@TotalFileMB")
-                totalSize = totalSize + CLng(serverXML.InnerXml)
-                serverXML = CallaTia2XMLDoc.SelectSingleNode("/CallaTia/CDVolume/@TotalFiles")
+                Dim summaryNode As XmlNode = CallaTia2XMLDoc.SelectSingleNode("/CallaTia/CDVolume/@TotalFileMB")
+                totalSize = totalSize + CLng(summaryNode.InnerXml)
+                summaryNode = CallaTia2XMLDoc.SelectSingleNode("/CallaTia/CDVolume/@TotalFiles")
 
-                totalFiles = totalFiles + CLng(serverXML.InnerXml)
+                totalFiles = totalFiles + CLng(summaryNode.InnerXml)
                 CallaTia2XMLDoc = Nothing
                 totalCallaTiaSize = totalCallaTiaSize + FileLen(CallaTiaPath & "\CDXML\" & fA)
                 totalDiscs = totalDiscs + 1

@@ -9,9 +9,6 @@ Imports Ripper
 Partial Public Class main
     Inherits System.Windows.Forms.Form
 
-#Region "Variable Declarations"
-#End Region
-
     ''' <summary>
     ''' Page loads whose local path starts with "/" and does not contain CDCOMMAND pass through
     ''' untouched. Every other navigation is stopped and read as a command.
@@ -52,7 +49,7 @@ Partial Public Class main
             Select Case LookingFor2
                 ' The modes are set through the mode list, which gotoHome reads the mode from.
                 Case "UPDATESOFTWARE"
-                    answer = CShort(MsgBox("CallaTia.Net will need to shutdown in order to download and install the current version." & vbCrLf & "Are you sure you want to do this?", MsgBoxStyle.YesNo, "CallaTia.Net"))
+                    answer = MsgBox("CallaTia.Net will need to shutdown in order to download and install the current version." & vbCrLf & "Are you sure you want to do this?", MsgBoxStyle.YesNo, "CallaTia.Net")
                     If answer = vbYes Then
                         ' End stops the process at once, without the usual form closing.
                         Shell("explorer http://downloads.example/Download/Setup.exe", AppWinStyle.MinimizedFocus)
@@ -121,7 +118,7 @@ Partial Public Class main
                 Dim CDXMLDoc As New XmlDocument()
 
                 oSearch = New CallaTia.Net.FileSearch
-                oSearch.descryptCDXML(CallaTiaPath & "\CDXML\" & CDReqd, CDXMLDoc)
+                oSearch.loadCDXML(CallaTiaPath & "\CDXML\" & CDReqd, CDXMLDoc)
                 oSearch = Nothing
 
                 Dim foundDoc As XmlNode
@@ -225,8 +222,8 @@ Partial Public Class main
                         Exit Do
                     End If
 
-                    answer = CShort(MsgBox("Please insert the CD labeled " & fileInfo.GivenLabel.Text & " and hit OK", MsgBoxStyle.OkCancel))
-                Loop While answer = CShort(vbOK)
+                    answer = MsgBox("Please insert the CD labeled " & fileInfo.GivenLabel.Text & " and hit OK", MsgBoxStyle.OkCancel)
+                Loop While answer = vbOK
 
                 fileInfo.Close()
                 fileInfo = Nothing
@@ -246,8 +243,8 @@ Partial Public Class main
 
             If InStr(e.Url.LocalPath, "PrevPage") > 0 Then
                 currentPage = currentPage - 1
-                If currentPage <= CLng(1) Then
-                    currentPage = CLng(1)
+                If currentPage <= 1 Then
+                    currentPage = 1
                 End If
                 gotoResultPage()
             End If
@@ -277,10 +274,10 @@ Partial Public Class main
         ' The catalogue is raw Deflate-compressed XML. It must be loaded fully before the streams
         ' are closed.
         XMLFile = New FileStream(CallaTiaPath & "\CDXML\" & ExploreFile, FileMode.Open, FileAccess.Read)
-        Dim Find As New System.IO.Compression.DeflateStream(XMLFile, IO.Compression.CompressionMode.Decompress, False)
+        Dim inflater As New System.IO.Compression.DeflateStream(XMLFile, IO.Compression.CompressionMode.Decompress, False)
 
-        searchDoc.Load(Find)
-        Find.Close()
+        searchDoc.Load(inflater)
+        inflater.Close()
         XMLFile.Close()
         ' The SearchCMB items start with a space, and the text must match them exactly.
         If SearchCMB.Text = " All Files" Then
@@ -340,7 +337,7 @@ Partial Public Class main
                             Continue Do
                         End If
 
-                        fileFound = myNodes.Item(CInt(ExplorerFileIndex))("FilePath").InnerXml & myNodes.Item(CInt(ExplorerFileIndex))("FileName").InnerXml
+                        fileFound = myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml & myNodes.Item(ExplorerFileIndex)("FileName").InnerXml
                         Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
                         updateExplorerFiles()
                         Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml).Selected = True
@@ -372,10 +369,10 @@ Partial Public Class main
         Dim myNodes As XmlNodeList = Nothing
         Dim XMLFile As FileStream
         XMLFile = New FileStream(CallaTiaPath & "\CDXML\" & ExploreFile, FileMode.Open, FileAccess.Read)
-        Dim Find As New System.IO.Compression.DeflateStream(XMLFile, IO.Compression.CompressionMode.Decompress, False)
+        Dim inflater As New System.IO.Compression.DeflateStream(XMLFile, IO.Compression.CompressionMode.Decompress, False)
 
-        searchDoc.Load(Find)
-        Find.Close()
+        searchDoc.Load(inflater)
+        inflater.Close()
         XMLFile.Close()
         If SearchCMB.Text = " All Files" Then
             myNodes = searchDoc.SelectNodes("/CallaTia/CDVolume/" & "FileInfo[FilePath[contains(., """ & UCase(Strings.Left(Folders.SelectedNode.Tag, Len(Folders.SelectedNode.Tag) - 1)) & """)]]" & "[FileName[contains(., " & XPathLiteral(UCase(LookingFor)) & ")] or FilePath[contains(., " & XPathLiteral(UCase(LookingFor)) & ")]]")
@@ -423,7 +420,7 @@ Partial Public Class main
                             Continue Do
                         End If
 
-                        fileFound = myNodes.Item(CInt(ExplorerFileIndex))("FilePath").InnerXml & myNodes.Item(CInt(ExplorerFileIndex))("FileName").InnerXml
+                        fileFound = myNodes.Item(ExplorerFileIndex)("FilePath").InnerXml & myNodes.Item(ExplorerFileIndex)("FileName").InnerXml
                         Folders.SelectedNode = getTreeNodeByText(Folders.Nodes, "\" & myNodes.Item(ExplorerFileIndex)("FilePath").InnerText)
                         updateExplorerFiles()
                         Files.FindItemWithText(myNodes.Item(ExplorerFileIndex)("FileName").InnerXml).Selected = True

@@ -1,6 +1,3 @@
-Imports CallaTia.Net.Ripper
-Imports CallaTia.Net.Utils
-Imports CallaTia.Net.FreeDB
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -14,11 +11,7 @@ Imports System.Xml.Xsl
 Partial Public Class main
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-Public Sub StartSoundSurfing()
+    Public Sub StartSoundSurfing()
         browser.Hide()
         searchPanel.Show()
 
@@ -34,10 +27,10 @@ Public Sub StartSoundSurfing()
         Dim discCount As Integer = 0
         Dim mainTemplate As String = ""
         Dim SoundFilesResults As String = ""
-        Dim oldSoundFilesResults As String
+        Dim soundFileResult As String
         Dim readText As String = ""
         Dim stopWatchForTime As New Stopwatch
-        Dim memBuffer As Long
+        Dim firstHitOnPage As Long
         stopWatchForTime.Start()
 
         totalSearchResults = 0
@@ -106,7 +99,7 @@ Public Sub StartSoundSurfing()
             ' This is the 1-based position of the first hit that belongs on this page. For
             ' example, page 3 at 20 per page gives 3*20+1-20 = 41. Hits counted in totalHits below
             ' this position are skipped rather than written.
-            memBuffer = (currentPage * resultsPerPage) + 1 - resultsPerPage
+            firstHitOnPage = (currentPage * resultsPerPage) + 1 - resultsPerPage
             partialHits = 0
             ' A page that filled up stopped inside a disc; the next page reads that disc again from its start.
             totalHits = hitsBeforeDisc
@@ -168,7 +161,7 @@ Public Sub StartSoundSurfing()
 
                     ' Every hit on this disc falls before the page's first position. The disc only
                     ' adds to the running hit count and refreshes the statistics.
-                    If totalHits + scanNodeList.Count < memBuffer Then
+                    If totalHits + scanNodeList.Count < firstHitOnPage Then
                         totalHits = totalHits + scanNodeList.Count 'Add the total matches found to my total hits so far. (See below why I need it)
                         scanNode = xmlDoc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle")
                         discTitle = scanNode.InnerXml
@@ -185,12 +178,12 @@ Public Sub StartSoundSurfing()
                             ' For example, 10 s for 5 discs with currentCount 41 gives 2*36 = 72
                             ' seconds. When discCount is 0 the division gives infinity and CInt
                             ' throws, which shows 0 seconds.
-                            PendTime.Text = CInt(CSng(stopWatchForTime.Elapsed.TotalSeconds.ToString / discCount) * (currentCount - discCount)) & " seconds"
+                            PendTime.Text = CInt(CSng(stopWatchForTime.Elapsed.TotalSeconds / discCount) * (currentCount - discCount)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
                         totalDiscScans.Text = (discCount)
-                        If CStr(CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds.ToString))) <> "0" Then DiscPerSec.Text = CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds.ToString)) Else DiscPerSec.Text = "N/A"
+                        If CStr(CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds))) <> "0" Then DiscPerSec.Text = CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds)) Else DiscPerSec.Text = "N/A"
 
                         ' DoEvents lets the labels repaint and lets UI events set abortSearch
                         ' while the scan runs on the UI thread.
@@ -205,10 +198,10 @@ Public Sub StartSoundSurfing()
                         TotalScanned.Text = fileScanned
                         totalFileResults.Text = totalResults
                         elaspedTime.Text = CInt(stopWatchForTime.Elapsed.TotalSeconds) & " seconds"
-                        If CStr(CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds.ToString))) <> "0" Then DiscPerSec.Text = CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds.ToString)) Else DiscPerSec.Text = "N/A"
+                        If CStr(CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds))) <> "0" Then DiscPerSec.Text = CInt(CSng(discCount / stopWatchForTime.Elapsed.TotalSeconds)) Else DiscPerSec.Text = "N/A"
 
                         Try
-                            PendTime.Text = CInt(CSng(stopWatchForTime.Elapsed.TotalSeconds.ToString / discCount) * (currentCount - discCount)) & " seconds"
+                            PendTime.Text = CInt(CSng(stopWatchForTime.Elapsed.TotalSeconds / discCount) * (currentCount - discCount)) & " seconds"
                         Catch
                             PendTime.Text = "0 seconds"
                         End Try
@@ -216,7 +209,7 @@ Public Sub StartSoundSurfing()
 
                         Application.DoEvents()
 
-                        If (totalHits + scanNodeList.Count) >= memBuffer And partialHits <= resultsPerPage Then ' start of processing
+                        If (totalHits + scanNodeList.Count) >= firstHitOnPage And partialHits <= resultsPerPage Then ' start of processing
 
                             For Each scanNode In scanNodeList
 
@@ -227,41 +220,41 @@ Public Sub StartSoundSurfing()
                                 If abortSearch = True Then Exit Do
 
 
-                                If totalHits >= memBuffer And partialHits <= resultsPerPage Then 'Start of matching for hits... when notmatching it passes through
+                                If totalHits >= firstHitOnPage And partialHits <= resultsPerPage Then 'Start of matching for hits... when notmatching it passes through
 
 
                                     totalResults = totalResults + 1
 
                                     scanNode("FileHits").InnerXml = CLng(scanNode("FileHits").InnerXml) + 1
-                                    oldSoundFilesResults = ""
-                                    oldSoundFilesResults = "<p style=""margin-top: 0; margin-bottom: 0""><b><u><font face=""MS Sans Serif"" color=""#0000FF"" size=""2"">"
+                                    soundFileResult = ""
+                                    soundFileResult = "<p style=""margin-top: 0; margin-bottom: 0""><b><u><font face=""MS Sans Serif"" color=""#0000FF"" size=""2"">"
 
                                     If scanNode("FileID") Is Nothing Then
-                                        oldSoundFilesResults = oldSoundFilesResults & "<a class=""l"" href=""CDCommand||OldFormat="">" & WebUtility.HtmlEncode(scanNode("FileName").InnerText) & "</a>"
+                                        soundFileResult = soundFileResult & "<a class=""l"" href=""CDCommand||OldFormat="">" & WebUtility.HtmlEncode(scanNode("FileName").InnerText) & "</a>"
                                     Else
-                                        oldSoundFilesResults = oldSoundFilesResults & "<a class=""l"" href=""CDCommand||OpenCDFile=" & WebUtility.HtmlEncode(scanNode("FileID").InnerText) & "*\*" & WebUtility.HtmlEncode(FName) & """>" & WebUtility.HtmlEncode(scanNode("FileName").InnerText) & "</a>"
+                                        soundFileResult = soundFileResult & "<a class=""l"" href=""CDCommand||OpenCDFile=" & WebUtility.HtmlEncode(scanNode("FileID").InnerText) & "*\*" & WebUtility.HtmlEncode(FName) & """>" & WebUtility.HtmlEncode(scanNode("FileName").InnerText) & "</a>"
                                     End If
 
-                                    oldSoundFilesResults = oldSoundFilesResults & "<table cellSpacing=""0"" cellPadding=""0"" border=""0"" id=""table1"" width=""780"">"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<tr>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<td class=""j"" width=""780"">"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1""><b>Media Title : </b>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "_CDTitle</font></p>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<p style=""margin-top: 0; margin-bottom: 0"">"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<p style=""margin-top: 0; margin-bottom: 0"">"
-                                    oldSoundFilesResults = oldSoundFilesResults & "<font size=""-2"" color=""#008000"">_Fullpath - _FileSize bytes - _FileDate</font><font size=""-1""><font color=""#008000"">"
-                                    oldSoundFilesResults = oldSoundFilesResults & "</font>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "</font></td>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "</tr>"
-                                    oldSoundFilesResults = oldSoundFilesResults & "</table>"
+                                    soundFileResult = soundFileResult & "<table cellSpacing=""0"" cellPadding=""0"" border=""0"" id=""table1"" width=""780"">"
+                                    soundFileResult = soundFileResult & "<tr>"
+                                    soundFileResult = soundFileResult & "<td class=""j"" width=""780"">"
+                                    soundFileResult = soundFileResult & "<p style=""margin-top: 0; margin-bottom: 0""><font size=""-1""><b>Media Title : </b>"
+                                    soundFileResult = soundFileResult & "_CDTitle</font></p>"
+                                    soundFileResult = soundFileResult & "<p style=""margin-top: 0; margin-bottom: 0"">"
+                                    soundFileResult = soundFileResult & "<p style=""margin-top: 0; margin-bottom: 0"">"
+                                    soundFileResult = soundFileResult & "<font size=""-2"" color=""#008000"">_Fullpath - _FileSize bytes - _FileDate</font><font size=""-1""><font color=""#008000"">"
+                                    soundFileResult = soundFileResult & "</font>"
+                                    soundFileResult = soundFileResult & "</font></td>"
+                                    soundFileResult = soundFileResult & "</tr>"
+                                    soundFileResult = soundFileResult & "</table>"
 
-                                    oldSoundFilesResults = oldSoundFilesResults & "</div><br>"
+                                    soundFileResult = soundFileResult & "</div><br>"
 
-                                    oldSoundFilesResults = Replace(oldSoundFilesResults, "_CDTitle", cdDiscTitle)
-                                    oldSoundFilesResults = Replace(oldSoundFilesResults, "_FileSize", WebUtility.HtmlEncode(scanNode("FileSize").InnerText))
-                                    oldSoundFilesResults = Replace(oldSoundFilesResults, "_Fullpath", WebUtility.HtmlEncode(scanNode("FilePath").InnerText))
-                                    oldSoundFilesResults = Replace(oldSoundFilesResults, "_FileDate", WebUtility.HtmlEncode(scanNode("FileCreationTime").InnerText))
-                                    SoundFilesResults = SoundFilesResults & oldSoundFilesResults
+                                    soundFileResult = Replace(soundFileResult, "_CDTitle", cdDiscTitle)
+                                    soundFileResult = Replace(soundFileResult, "_FileSize", WebUtility.HtmlEncode(scanNode("FileSize").InnerText))
+                                    soundFileResult = Replace(soundFileResult, "_Fullpath", WebUtility.HtmlEncode(scanNode("FilePath").InnerText))
+                                    soundFileResult = Replace(soundFileResult, "_FileDate", WebUtility.HtmlEncode(scanNode("FileCreationTime").InnerText))
+                                    SoundFilesResults = SoundFilesResults & soundFileResult
                                     partialHits = partialHits + 1
 
                                     ' Leaving the file loop here skips the Dir() call below. The

@@ -10,7 +10,7 @@ Partial Public Class main
         If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         CDExploreHolder.Visible = False
         CDExplore.Visible = False
@@ -65,9 +65,9 @@ Partial Public Class main
 
 
         currentPage = 0
-        resultsPerPage = 20.0
-        rowsPerPage = 16.0
-        maxPagesPerPage = 3.0
+        resultsPerPage = 20
+        rowsPerPage = 16
+        maxPagesPerPage = 3
         gotoHome()
 
         If Command() <> "" And InStr(UCase(Command()), "CALLATIA://") > 0 Then
@@ -129,7 +129,7 @@ Partial Public Class main
     End Sub
 
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub main_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         SearchBox.Width = 400
 

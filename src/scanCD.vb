@@ -16,7 +16,6 @@ Public Class scanCD
         Dim cdId As String
         Dim drivenum As Short
         Dim zipStream As System.IO.Compression.DeflateStream
-        Dim ds As DataSet
 
         Dim dupeFilename As String = ""
         dupeFilename = checkIfDuplicateCd()
@@ -36,7 +35,6 @@ Public Class scanCD
         Dim xmlExists As Boolean
 
         Dim thisFileInfo As System.IO.FileInfo
-        Dim oFileStream As System.IO.FileStream
         Dim result As Freedb.QueryResult
         Dim xmlWriter As XmlTextWriter
         Dim totalfilesize As Long
@@ -55,8 +53,6 @@ Public Class scanCD
         System.Windows.Forms.Application.DoEvents()
 
         Dim fileCount As Long
-        Dim xmldocq As System.Xml.XmlDocument
-        Dim vol As String
 
 
         Dim cdGuid As Guid = Guid.NewGuid()
@@ -113,12 +109,12 @@ Public Class scanCD
             ' DriveTypes is filled in step with Drivelist by initdrives, so the same index
             ' describes the same drive.
             If DriveTypes.Items(Drivelist.SelectedIndex).ToString = "Audio CD" Then
-                Dim ETfh As New Freedb.FreedbHelper
-                ETfh.UserName = "CallaTia2006"
-                ETfh.Hostname = "CallaTia2006"
-                ETfh.ClientName = "CallaTia2006"
-                ETfh.Version = "1.0"
-                ETfh.SetDefaultSiteAddress(Preferences.TheAudioServer.Text)
+                Dim freedbClient As New Freedb.FreedbHelper
+                freedbClient.UserName = "CallaTia2006"
+                freedbClient.Hostname = "CallaTia2006"
+                freedbClient.ClientName = "CallaTia2006"
+                freedbClient.Version = "1.0"
+                freedbClient.SetDefaultSiteAddress(Preferences.TheAudioServer.Text)
                 If myDrive.Open(Strings.Left(Drivelist.SelectedItem, 1)) = False Then
                     bIsAudio = False
                     GoTo GetAudioCDNameError
@@ -139,7 +135,7 @@ Public Class scanCD
                 Dim collection As New Freedb.QueryResultCollection()
                 Dim response As String = String.Empty
                 Try
-                    response = ETfh.Query(cddbQuery, result, collection)
+                    response = freedbClient.Query(cddbQuery, result, collection)
                 Catch ex As Exception
                     MessageBox.Show("Unable to retrieve Audio CD track descriptions. Please check your internet connection.")
                     GoTo GetAudioCDNameError
@@ -149,7 +145,7 @@ Public Class scanCD
                 ' Only "200" leads to reading track titles, and bIsAudio is set only when an entry
                 ' actually comes back.
                 If response = "200" Then
-                    response = ETfh.Read(result, myCd)
+                    response = freedbClient.Read(result, myCd)
                     If myCd IsNot Nothing Then bIsAudio = True
 
                 Else
@@ -159,7 +155,7 @@ Public Class scanCD
 ' Every failure above lands here with bIsAudio False, so the catalogue falls back to file names
 ' instead of track titles.
 GetAudioCDNameError:
-                ETfh = Nothing
+                freedbClient = Nothing
             End If
 
         End If
@@ -425,8 +421,8 @@ contfileloop:
         status5.Text = "Done"
         status6.Text = "Working"
         System.Windows.Forms.Application.DoEvents()
-        Dim dsEncrypt As New DataSet
-        dsEncrypt.ReadXml(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename)
+        Dim dsCatalogue As New DataSet
+        dsCatalogue.ReadXml(main.CallaTiaPath & "\CDXML\" + CallaTiaFilename)
         ' The extra copy is not needed for the catalogue, so a drive root that can't be written
         ' doesn't stop the scan.
         Try
@@ -437,13 +433,13 @@ contfileloop:
         ' The catalogue is re-saved as deflate data under an "ENC" prefix. Then the plain file is
         ' deleted, and the compressed one is copied back under the .CDX name. checkIfDuplicateCd
         ' reads every .CDX through a DeflateStream, so the final file must be compressed.
-        Dim oEncryptedFileStream As New System.IO.FileStream(main.CallaTiaPath & "\CDXML\ENC" + CallaTiaFilename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-        zipStream = New System.IO.Compression.DeflateStream(oEncryptedFileStream, System.IO.Compression.CompressionMode.Compress, False)
-        dsEncrypt.WriteXml(zipStream)
+        Dim compressedFileStream As New System.IO.FileStream(main.CallaTiaPath & "\CDXML\ENC" + CallaTiaFilename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+        zipStream = New System.IO.Compression.DeflateStream(compressedFileStream, System.IO.Compression.CompressionMode.Compress, False)
+        dsCatalogue.WriteXml(zipStream)
         ' Closing the DeflateStream flushes the last compressed block. With leaveOpen False it
         ' also closes the file stream.
         zipStream.Close()
-        oEncryptedFileStream.Close()
+        compressedFileStream.Close()
 
         Kill(main.CallaTiaPath & "\CDXML\" & CallaTiaFilename)
 
@@ -566,12 +562,12 @@ contfileloop:
         End If
 
         Dim myDrive As New Ripper.CDDrive
-        Dim ETfh As New Freedb.FreedbHelper
-        ETfh.UserName = "CallaTia2006"
-        ETfh.Hostname = "CallaTia2006"
-        ETfh.ClientName = "CallaTia2006"
-        ETfh.Version = "1.0"
-        ETfh.SetDefaultSiteAddress(Preferences.TheAudioServer.Text)
+        Dim freedbClient As New Freedb.FreedbHelper
+        freedbClient.UserName = "CallaTia2006"
+        freedbClient.Hostname = "CallaTia2006"
+        freedbClient.ClientName = "CallaTia2006"
+        freedbClient.Version = "1.0"
+        freedbClient.SetDefaultSiteAddress(Preferences.TheAudioServer.Text)
 
         If myDrive.Open(drive) = False Then
             MessageBox.Show("Unable to access CD Drive: " & drive)
@@ -593,9 +589,9 @@ contfileloop:
 
         Dim result As Freedb.QueryResult = Nothing
         Dim collection As New Freedb.QueryResultCollection()
-        Dim response2 As String = String.Empty
+        Dim response As String = String.Empty
         Try
-            response2 = ETfh.Query(cddbQuery, result, collection)
+            response = freedbClient.Query(cddbQuery, result, collection)
         Catch ex As Exception
             'Unable to retrieve Audio CD track descriptions. Check your internet connect or freedb servers may be down.  
             Return "Audio CD"
@@ -603,16 +599,16 @@ contfileloop:
 
 
         ' "210" and "211" list several or inexact matches, so no single title is used.
-        If response2 = "210" Or response2 = "211" Then
-            ETfh = Nothing
+        If response = "210" Or response = "211" Then
+            freedbClient = Nothing
             myDrive = Nothing
             Return ("Audio CD")
-        ElseIf response2 = "200" Then
-            ETfh = Nothing
+        ElseIf response = "200" Then
+            freedbClient = Nothing
             myDrive = Nothing
             Return (result.Title)
         Else
-            ETfh = Nothing
+            freedbClient = Nothing
             myDrive = Nothing
             Return "Audio CD"
 
@@ -625,7 +621,7 @@ contfileloop:
         Shell("explorer " + Strings.Left(Drivelist.SelectedItem.ToString, 2), vbNormalFocus)
 
     End Sub
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
+    Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
 
         DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
@@ -638,7 +634,6 @@ contfileloop:
         Dim dupeVolumeLabel As String = ""
         Dim dupeFreeSpace As String = ""
         Dim dupeTotalSize As String = ""
-        Dim returnVar As String = ""
 
 
         ' errorX starts True, so if no drive position matches, the function returns "ERROR_X".
@@ -674,7 +669,6 @@ contfileloop:
             Dim folderFile As String
             Dim deCompStream As System.IO.Compression.DeflateStream
             Dim CallaTiaDataStream As System.IO.FileStream
-            Dim result As String
             ' Dir() with no argument continues the same "*.CDX" listing. An empty result means
             ' nothing has been catalogued yet.
             folderFile = Dir(main.CallaTiaPath & "\CDXML\" & "*.CDX")
@@ -754,8 +748,7 @@ CheckDupeError:
                     ' The first matching catalogue wins, and its file name, e.g. "abc.CDX", is
                     ' returned.
                     If numberOfValues = 3 Then
-                        returnVar = folderFile
-                        Return returnVar
+                        Return folderFile
                     End If
 
 

@@ -57,13 +57,13 @@ Public Class ScanPartsTests
         Dim cdx = New Catalogue With {.Title = "Read me"}.Add("\DOCS", "A.TXT").Save(folder, "A.CDX")
         Dim reader As New CallaTia.Net.FileSearch
         Dim doc As New XmlDocument
-        reader.descryptCDXML(cdx, doc)
+        reader.loadCDXML(cdx, doc)
         Assert.Equal("Read me", doc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle").Value)
         Assert.Equal("\DOCS", doc.SelectSingleNode("/CallaTia/CDVolume/FileInfo/FilePath").InnerText)
         Dim plain = Path.Combine(folder, "plain.CDX")
         File.WriteAllText(plain, "<CallaTia/>")
         Dim other As New XmlDocument
-        reader.descryptCDXML(plain, other)
+        reader.loadCDXML(plain, other)
         Assert.Null(other)
     End Sub
 

@@ -43,7 +43,7 @@ Public Class ManageTests
         Assert.Equal({"New name"}, listed)
         Dim doc As New XmlDocument
         Dim reader As New CallaTia.Net.FileSearch
-        reader.descryptCDXML(path, doc)
+        reader.loadCDXML(path, doc)
         Assert.Equal("New name", doc.SelectSingleNode("/CallaTia/CDVolume/@GivenDiscTitle").Value)
         Ui.Search(m, " All Files", "notes")
         Assert.Contains("New name", Ui.StartupFile("Results1.html"))
@@ -131,7 +131,7 @@ Public Class ManageTests
         Ui.Run(Sub()
                    Ui.AnswerMessages(DialogResult.Yes)
                    m.SearchCMB.Items.Clear()
-                   GetType(CallaTia.Net.main).GetMethod("Form1_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
+                   GetType(CallaTia.Net.main).GetMethod("main_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
                End Sub)
         Assert.Equal("True", GetSetting("CallaTia.Net 2006", "Config", "GetAudioTracks", ""))
         Assert.Equal("us.freedb.org", GetSetting("CallaTia.Net 2006", "Config", "AudioTrackURL", ""))
