@@ -52,7 +52,6 @@ Public Class ExploreClass
 
     Dim spinner As String = "/"
     Dim spinnerCount As Int16 = 1
-    Dim dirCount As Long = -1
     Dim xpre = ""
     Dim xpost = ""
     Dim scanCDOut As Boolean = False
@@ -131,7 +130,6 @@ Public Class ExploreClass
 
       Dim TempDir As String = "\"
       Dim TempDirParent As String
-      Dim targDir As Long = 0
       TempDirParent = ""
       ' Adds one level per pass. For Music\Rock\ the first pass gives \Music\ under \, and the
       ' second gives \Music\Rock\ under \Music\. The loop stops once TempDir without its leading \

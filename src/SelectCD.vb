@@ -66,17 +66,17 @@ Public Class SelectCD
         End If
 
 
-        Dim MorePages() As String
+        Dim cdxFiles() As String
 
         ' Slot 0 is never filled, so entries run from 1 and totalfiles ends as the file count.
-        ' With three files, MorePages spans 0 to 3, GetLength is 4 and totalfiles is 3.
+        ' With three files, cdxFiles spans 0 to 3, GetLength is 4 and totalfiles is 3.
         Do
             totalfiles = totalfiles + 1
-            ReDim Preserve MorePages(totalfiles)
-            MorePages(totalfiles) = tempStr
+            ReDim Preserve cdxFiles(totalfiles)
+            cdxFiles(totalfiles) = tempStr
             tempStr = Dir()  ' Get next entry
         Loop While tempStr <> ""
-        totalfiles = MorePages.GetLength(0) - 1
+        totalfiles = cdxFiles.GetLength(0) - 1
 
         ' Walks from the last file down to slot 1. The visible order comes from the list's
         ' ascending sort, not from this loop.
@@ -86,7 +86,7 @@ Public Class SelectCD
 
             Dim fs As FileSearch
             fs = New FileSearch
-            fs.loadCDXML(main.CallaTiaPath & "\CDXML\" & MorePages(totalfiles), tempDoc)
+            fs.loadCDXML(main.CallaTiaPath & "\CDXML\" & cdxFiles(totalfiles), tempDoc)
             fs = Nothing
 
             Dim item As ListViewItem
@@ -100,7 +100,7 @@ Public Class SelectCD
             item.Text = ReturnNode.InnerXml
 
 
-            item.Tag = MorePages(totalfiles)
+            item.Tag = cdxFiles(totalfiles)
 
             ReturnNode = tempDoc.SelectSingleNode("//CallaTia/CDVolume/@DateGenerated")
             item.SubItems.Add(ReturnNode.InnerXml)
@@ -128,7 +128,7 @@ Public Class SelectCD
         Loop
 
         'Erase the array
-        MorePages = Nothing
+        cdxFiles = Nothing
 
     End Sub
 

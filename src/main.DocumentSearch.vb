@@ -13,11 +13,9 @@ Partial Public Class main
         Dim totalPage As Short
         Dim badEntry As Boolean
         Dim CDXMLresults As String
-        Dim pageSize As Short
         Dim i As Long
         Dim discCount As Short
         Dim resultData As String
-        Dim FilesProcessed As Integer
 
         Dim resultAdd As String
         Dim firstHitOnPage As Long
@@ -30,8 +28,6 @@ Partial Public Class main
         Dim multipageSearch As Boolean
         browser.Hide()
         searchPanel.Show()
-        FilesProcessed = 0
-        pageSize = 20
         currentPage = 1
         multipageSearch = False
         searchText = SearchBox.Text

@@ -397,7 +397,6 @@ Partial Public Class main
 
     Private Sub updateExplorerFiles()
 
-        Dim exploreSearch As New XmlDocument
         Dim exploreCD As FileStream
         Dim exploreUncompressed As DeflateStream
         Dim exploreCallaTiaNode As XmlNode

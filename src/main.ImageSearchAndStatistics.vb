@@ -17,8 +17,6 @@ Partial Public Class main
         browser.Hide()
         searchPanel.Show()
 
-        Dim counter As Integer = 0
-        Dim theMaxPerPage As Short = 20
         currentPage = 1
         Dim recCount As Boolean = False
 
@@ -28,7 +26,6 @@ Partial Public Class main
         Dim totalDiscsScanned As Integer = 0
         Dim header As String = ""
         Dim pictureGallery As String = ""
-        Dim previewXML As String = ""
 
         timer = New System.Diagnostics.Stopwatch
         timer.Start()
@@ -36,7 +33,6 @@ Partial Public Class main
         totalResults = 0
         Dim resultSize As Long = 0
         Dim resultsOnPage As Long = 5
-        Dim maxResultReached As Boolean = False
         Dim searchPageCounter As Short = 0
         Dim pageCounter As Short = 0
         Dim Done As Boolean = False

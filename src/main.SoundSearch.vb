@@ -15,9 +15,6 @@ Partial Public Class main
         browser.Hide()
         searchPanel.Show()
 
-        Dim pageSize As Short
-        Dim i As Integer = 0
-        pageSize = 20
         currentPage = 1
         Dim redo As Boolean = False
 
@@ -28,7 +25,6 @@ Partial Public Class main
         Dim mainTemplate As String = ""
         Dim SoundFilesResults As String = ""
         Dim soundFileResult As String
-        Dim readText As String = ""
         Dim stopWatchForTime As New Stopwatch
         Dim firstHitOnPage As Long
         stopWatchForTime.Start()
@@ -38,7 +34,6 @@ Partial Public Class main
 
         Dim partialHits As Long = 0
 
-        Dim allPageDefined As Boolean = False
         Dim lastPage As Short = 0
         Dim requestedPage As Short = 0
 

@@ -665,7 +665,6 @@ contfileloop:
         If errorX = False Then
 
             Dim xmldoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
-            Dim xmlNodes As System.Xml.XmlNodeList = Nothing
             Dim folderFile As String
             Dim deCompStream As System.IO.Compression.DeflateStream
             Dim CallaTiaDataStream As System.IO.FileStream
