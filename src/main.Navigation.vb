@@ -164,7 +164,6 @@ Partial Public Class main
                 ' showing the file dialog.
                 Do
                     foundcd = False
-                    'Begin Modify
                     drives = DriveInfo.GetDrives()
                     For Each drive In drives
                         If drive.DriveType = DriveType.CDRom Then
@@ -200,7 +199,6 @@ Partial Public Class main
                                     ' The volume-label test below never runs for it.
                                     Continue For
                                 End If
-                                'End Modify
                                 ChDir(drive.RootDirectory.Name)
                                 ' FileLen throws when the file is missing or the drive is not
                                 ' ready. The catch below then skips the drive. A zero-length file
