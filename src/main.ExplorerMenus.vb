@@ -115,7 +115,7 @@ exit_sub:
 
     Public Sub DisplayOpenWith(ByVal strFile As String)
         On Error Resume Next
-        Shell("rundll32.exe shell32.dll, OpenAs_RunDLL " & strFile, 2)
+        Shell("rundll32.exe shell32.dll, OpenAs_RunDLL " & strFile, AppWinStyle.MinimizedFocus)
     End Sub
 
     Private Sub ToolStrip3_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles ToolStrip3.ItemClicked
